@@ -1,0 +1,12 @@
+Imports Microsoft.VisualBasic
+Module modOptions_Shared
+    ''' <summary>
+    ''' Bare XML file names with no folder part, so a directory must be joined to them before any
+    ''' file is opened or saved.
+    ''' </summary>
+    Public Const PROGRAM_OPTIONS_GENERAL_FILENAME As String = "ProgramOptionsGeneral.xml"
+    Public Const PROGRAM_OPTIONS_ADMIN_FILENAME As String = "ProgramOptionsAdmin.xml"
+    Public Const PROGRAM_OPTIONS_RECENT_LIST_FILENAME As String = "ProgramOptionsRecentList.xml"
+    Public Const ADMIN_USER_SETTINGS_FILENAME As String = "AdminOverrideSettings.xml"
+    Public Const PROGRAM_OPTIONS_PRINT_FILENAME As String = "ProgramOptionsPrint.xml"
+End Module
