@@ -193,7 +193,7 @@ Module modHardwareIds_Shared
                 Dim sFileName As String = sFolderPath & "DevPCs.txt"
                 If FileExists(sFileName) Then
                     Dim sXmlString As String = ""
-                    OpenTextFile(sFileName, sXmlString)
+                    OpenTextFile(sFileName, sXmlString, True)
                     ' sVar is a single Object slot passed to GetXmlValue for every lookup. It is
                     ' reseeded with a typed value before each call and converted back afterwards.
                     Dim nNumPCs As Integer = 0, sVarName As String = "", sVar As Object = nNumPCs

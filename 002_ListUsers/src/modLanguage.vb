@@ -16,6 +16,18 @@ Module modLanguage
     ''' column and one text column per language, named "Lang" followed by the language number.
     ''' </summary>
     Public tblLang As New DataTable
+    ''' <summary>
+    ''' Message ids that the shared file routines pass to GetMsg; _0_ shows its first variable alone.
+    ''' </summary>
+    Enum eMsg
+        _0_ = 19000
+        Could_Not_Open = 19001
+        Could_Not_Rename = 19002
+        File_In_Use = 19003
+        Filename_contains_invalid_characters = 19004
+        Folderpath_contains_invalid_characters = 19005
+        Invalid_Characters_Used = 19006
+    End Enum
 #End Region
 
     ''' <summary>
@@ -25,7 +37,7 @@ Module modLanguage
     Public Sub LoadLanguageTable()
         ' The file name is appended directly to LanguageLocation, so that folder path must already
         ' end with a path separator.
-        Dim strFile As String = LanguageLocation & "LangTableUE.xml"
+        Dim strFile As String = ProgramFolders.LanguageLocation & "LangTableUE.xml"
         Try
             tblLang.ReadXml(strFile)
             ' Making Id the primary key is what lets GetMsg use Rows.Find. Without it, Find throws

@@ -1,5 +1,6 @@
 Public Enum eDialogButtons
     OkOnly
+    OK = OkOnly
     OkCancel
     YesNo
     YesNoCancel
@@ -17,4 +18,6 @@ Public Enum eDialogIcon
     Save
     SaveAs
     LicenseSelection
+    Information
+    Success
 End Enum

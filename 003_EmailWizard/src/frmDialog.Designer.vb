@@ -725,6 +725,8 @@ Partial Class frmDialog
 		Me.ImageList1.Images.SetKeyName(5, "SaveAs")
 		Me.ImageList1.Images.SetKeyName(6, "Ok")
 		Me.ImageList1.Images.SetKeyName(7, "LicenseSelection")
+		Me.ImageList1.Images.SetKeyName(8, "Information")
+		Me.ImageList1.Images.SetKeyName(9, "Success")
 		'
 		'chkDoNotShowMessageAgain
 		'

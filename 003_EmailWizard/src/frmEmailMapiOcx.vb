@@ -228,6 +228,48 @@ Public Class frmEmailMapiOcx
                                            Optional Attach2Name As String = "",
                                            Optional ByRef ErrorCode As Long = 0,
                                            Optional ByRef ErrorDescription As String = "") As Boolean
+        ' The Simple MAPI controls hand the message to the default mail client, which shows it to
+        ' the user to review and send. Empty recipients and attachments are left out.
+        Try
+            Dim MAPISession As Object = CreateObject("MSMAPI.MAPISession")
+            Dim MAPIMessages As Object = CreateObject("MSMAPI.MAPIMessages")
+            MAPISession.DownLoadMail = False
+            MAPISession.SignOn()
+            MAPIMessages.SessionID = MAPISession.SessionID
+            MAPIMessages.Compose()
+
+            Dim Recipients(,) As Object = {{MAPI_TO, strTo1Email, strTo1Name}, {MAPI_TO, strTo2Email, strTo2Name},
+                                           {MAPI_CC, strCc1Email, strCc1Name}, {MAPI_CC, strCc2Email, strCc2Name}}
+            For i As Integer = 0 To Recipients.GetUpperBound(0)
+                If Recipients(i, 1) <> "" Then
+                    MAPIMessages.RecipIndex = MAPIMessages.RecipCount
+                    MAPIMessages.RecipType = Recipients(i, 0)
+                    MAPIMessages.RecipAddress = Recipients(i, 1)
+                    MAPIMessages.RecipDisplayName = If(Recipients(i, 2) <> "", Recipients(i, 2), Recipients(i, 1))
+                End If
+            Next
+
+            MAPIMessages.MsgSubject = strSubject
+            MAPIMessages.MsgNoteText = strBody
+
+            Dim Attachments(,) As String = {{Attach1PathAndFilename, Attach1Name}, {Attach2PathAndFilename, Attach2Name}}
+            For i As Integer = 0 To Attachments.GetUpperBound(0)
+                If Attachments(i, 0) <> "" Then
+                    MAPIMessages.AttachmentIndex = MAPIMessages.AttachmentCount
+                    MAPIMessages.AttachmentPosition = MAPIMessages.AttachmentIndex
+                    MAPIMessages.AttachmentPathName = Attachments(i, 0)
+                    MAPIMessages.AttachmentName = If(Attachments(i, 1) <> "", Attachments(i, 1), GetFilenameGivenPathAndFilename(Attachments(i, 0)))
+                End If
+            Next
+
+            MAPIMessages.Send(True)
+            MAPISession.SignOff()
+            Return True
+        Catch ex As Exception
+            ErrorCode = Err.Number
+            ErrorDescription = Err.Description
+            Return False
+        End Try
     End Function
 
     ''' <summary>

@@ -76,6 +76,11 @@ Namespace My
                     .UserConfigMyDocs = .MyDocuments & "UserConfig\"
                     .ProgramOptions.GeneralPathAndFilename = .UserConfigMyDocs & "ProgramOptionsGeneral.xml"
 
+                    ' Nothing else creates the folders that the jobs write into.
+                    For Each sFolder As String In {.TempLocation, .ErrorLogsLocation, .UserConfigMyDocs}
+                        IO.Directory.CreateDirectory(sFolder)
+                    Next
+
                 End With
 
                 ' Called only after every folder path has been assigned.
