@@ -117,7 +117,7 @@ Module modRegistry
             ' CreateSubKey opens the section writable and creates any missing keys along the path.
             rk = rk.CreateSubKey(Section)
 
-            If Value = Nothing Then Value = "" ' Ensure setting a value will not throw an null reference exception.
+            If Value Is Nothing Then Value = "" ' Ensure setting a value will not throw an null reference exception.
 
             ' SetValue picks the registry kind from the runtime type: Integer becomes a DWORD,
             ' String a string value, String() a multi-string and Byte() binary.

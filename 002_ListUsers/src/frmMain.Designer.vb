@@ -149,7 +149,7 @@ Partial Class frmMain
         Me.tlpNwlsSearch.Controls.Add(Me.chkCmDglNwSearchEnabled, 2, 0)
         Me.tlpNwlsSearch.Controls.Add(Me.chkCmActNwSearchEnabled, 0, 0)
         Me.tlpNwlsSearch.Controls.Add(Me.lblNwlsNote, 0, 2)
-        Me.tlpNwlsSearch.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tlpNwlsSearch.Dock = System.Windows.Forms.DockStyle.Top
         Me.tlpNwlsSearch.Location = New System.Drawing.Point(10, 20)
         Me.tlpNwlsSearch.Name = "tlpNwlsSearch"
         Me.tlpNwlsSearch.RowCount = 3

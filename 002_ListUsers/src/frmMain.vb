@@ -400,7 +400,7 @@ Public Class frmMain
     Private Function GetTableGroupBy(FirmCode As UInt32, ProductCode As UInt32, FeatureMap As UInt32, strDglSn As String, ServerName As String, MaxUsers As Integer, FreeUsers As Integer) As String
         Try
             'Get ProductName
-            Dim strProdName = GetProductNameGivenProductId(CStr(ProductCode), VerConfig.ProgramVersion.Major)
+            Dim strProdName = GetProductNameGivenProductId(GetProductIdGivenWibuProductCode(CStr(ProductCode)), VerConfig.ProgramVersion.Major)
 
             'Get Feature SetName
             Dim featureId = GetCmStickProgramFeatureSet(FeatureMap)

@@ -200,7 +200,7 @@ Module modRegistry
             objectReg = objectReg.CreateSubKey(Section)
 
             '*** Set value
-            If Value = Nothing Then Value = ""
+            If Value Is Nothing Then Value = ""
             ' CreateSubKey above opens the path for writing and creates any missing parts.
             ' SetValue chooses the registry kind from the runtime type, so an Integer becomes a
             ' DWORD and a String becomes a string value.

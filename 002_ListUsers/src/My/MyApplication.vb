@@ -1,0 +1,51 @@
+Namespace My
+
+    Partial Friend Class MyApplication
+
+        Private Sub MyApplication_Startup(sender As Object, e As ApplicationServices.StartupEventArgs) Handles Me.Startup
+
+            Try
+
+                GetWindowsDpiSetting()
+
+                With ProgramFolders
+
+                    .AppLocation = System.AppDomain.CurrentDomain.BaseDirectory()
+                    If Not .AppLocation.EndsWith("\") Then .AppLocation &= "\"
+                    .LanguageLocation = .AppLocation & "Language\"
+
+                    .AppDataCommon = GetAppCommonDataPath(False)
+                    .MyDocuments = GetAppCommonDataPath(True)
+                    .TempLocation = .MyDocuments & "Temp\"
+                    .ErrorLogsLocation = .MyDocuments & "ErrorLogs\"
+                    .UserConfigMyDocs = .MyDocuments & "UserConfig\"
+                    .ProgramOptions.GeneralPathAndFilename = .UserConfigMyDocs & "ProgramOptionsGeneral.xml"
+
+                    ' Nothing else creates the folders that the program writes into.
+                    For Each sFolder As String In {.TempLocation, .ErrorLogsLocation, .UserConfigMyDocs}
+                        IO.Directory.CreateDirectory(sFolder)
+                    Next
+
+                End With
+
+                ' The container in use is the optional command-line argument "mask-serial" (e.g.
+                ' 3-1234567); without it, serial 0 means that none is in use.
+                WibuUsedBoxInfo = New CodeMeter.CmBoxInfo
+                Dim sMaskSerial() As String = Command().Trim().Split("-"c)
+                If sMaskSerial.Length = 2 AndAlso IsNumeric(sMaskSerial(0)) AndAlso IsNumeric(sMaskSerial(1)) Then
+                    WibuUsedBoxInfo.BoxMask = CUShort(sMaskSerial(0))
+                    WibuUsedBoxInfo.SerialNumber = CUInt(sMaskSerial(1))
+                End If
+
+                ' Loads the options and the language table, after every folder path is set.
+                SetVerConfig()
+
+            Catch ex As Exception
+                ErrorHandler("", MsgBoxStyle.OkOnly, True, True)
+            End Try
+
+        End Sub
+
+    End Class
+
+End Namespace
