@@ -194,8 +194,51 @@ Namespace Syncfusion.Windows.Forms.Tools
     ''' </summary>
     Public Class MaskedEditBox
         Inherits MaskedTextBox
+        Implements ISupportInitialize
+
+        ''' <summary>Text keeps the padding character in every unfilled position, as "1-23#####".</summary>
+        Public Sub New()
+            TextMaskFormat = MaskFormat.IncludePromptAndLiterals
+        End Sub
+
+        ''' <summary>Setting the mask keeps that text format (Mono's MaskedTextBox resets it).</summary>
+        Public Shadows Property Mask As String
+            Get
+                Return MyBase.Mask
+            End Get
+            Set(value As String)
+                MyBase.Mask = value
+                TextMaskFormat = MaskFormat.IncludePromptAndLiterals
+            End Set
+        End Property
 
         Public Property BeforeTouchSize As Size
+        Public Property PassivePromptCharacterInt As Integer
+        Public Property ThemeName As String
+
+        Public Property PaddingCharacterInt As Integer
+            Get
+                Return AscW(PromptChar)
+            End Get
+            Set(value As Integer)
+                PromptChar = ChrW(value)
+            End Set
+        End Property
+
+        Public Property PromptCharacterInt As Integer
+            Get
+                Return AscW(PromptChar)
+            End Get
+            Set(value As Integer)
+                PromptChar = ChrW(value)
+            End Set
+        End Property
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
 
         Public Property PaddingCharacter As Char
             Get

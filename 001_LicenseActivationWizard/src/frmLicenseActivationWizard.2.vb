@@ -34,11 +34,11 @@ Partial Public Class frmLicenseActivationWizard
         '-----------------------------------------------------------------------
         Try
             With tabMain
-                ' On the welcome page, Previous does not move at all: it calls LaunchCalvaTro, and
+                ' On the welcome page, Previous does not move at all: it calls LaunchSERVOsoft, and
                 ' the button state is not recomputed. SetPrevNextEnabledCloseFinishVisible enables
                 ' this button there only when not upgrading and the configured executable exists.
                 If .SelectedIndex = .TabPages.IndexOf(tpgWelcome) Then
-                    Call LaunchCalvaTro()
+                    Call LaunchSERVOsoft()
                 Else
                     If .SelectedIndex = .TabPages.IndexOf(tpgLicenseType) Then
                         .SelectedIndex = .TabPages.IndexOf(tpgWelcome)
@@ -208,6 +208,19 @@ Partial Public Class frmLicenseActivationWizard
                             btnPrev.Enabled = False
                             btnNext.Enabled = False
 
+                            ' The product's licences already at the licence location (on the
+                            ' dongle found, or in the activation containers reached) are listed
+                            ' for the new-or-upgrade page, in the order of ExistingLicense.
+                            Call GetListOfProductCodeEntriesForAFirmCode(WibuFirmCode, WibuProductCode, ExistingLicense, thisCmAccessOption, If(IsCmStickFirmCode(WibuFirmCode), thisCmDglCurrentBoxInfo, Nothing))
+                            bExistingLicenses = ExistingLicense IsNot Nothing
+                            cbExistingLicenses.Items.Clear()
+                            If bExistingLicenses Then
+                                For Each stLicense As stExistingLicense In ExistingLicense
+                                    cbExistingLicenses.Items.Add(stLicense.ProductName)
+                                Next
+                                cbExistingLicenses.SelectedIndex = 0
+                            End If
+
                             If bExistingLicenses Then
                                 ' Preselects the existing-license option so tpgNewOrUpgrade opens
                                 ' with a choice already made.
@@ -264,7 +277,7 @@ Partial Public Class frmLicenseActivationWizard
                 With tabMain
                     Select Case .SelectedIndex
                         Case .TabPages.IndexOf(tpgWelcome)
-                            btnPrev.Enabled = (Not WizardConfig.bUpgradeLicense) AndAlso FileExists(WizardConfig.CalvaTroExePathAndFilename)
+                            btnPrev.Enabled = (Not WizardConfig.bUpgradeLicense) AndAlso FileExists(WizardConfig.SERVOsoftExePathAndFilename)
                             btnNext.Enabled = True
                         ' The last page of each path disables Next, because btnNext_Click has no
                         ' step that leaves these pages.

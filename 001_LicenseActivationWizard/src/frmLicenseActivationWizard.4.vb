@@ -346,9 +346,9 @@ Partial Public Class frmLicenseActivationWizard
             Me.Hide()
 
             If FileExists(WizardConfig.SERVOsoftExePathAndFilename) Then
-                ' The path is wrapped in quotes so that folders with spaces are passed as one
-                ' argument. Close runs whether or not the file exists.
-                System.Diagnostics.Process.Start("""" & WizardConfig.SERVOsoftExePathAndFilename & """")
+                ' The path is the file name itself, spaces and all (in quotes Mono would not find
+                ' it). Close runs whether or not the file exists.
+                System.Diagnostics.Process.Start(WizardConfig.SERVOsoftExePathAndFilename)
             End If
 
             Close()

@@ -93,9 +93,9 @@ Partial Public Class frmLicenseActivationWizard
                         strCcEmail = VerConfig.LicenseActivationEmailMsgCcEmail
                     End If
                     Dim strCompany As String = txtCompany.Text
-                    ' The web form receives line breaks as literal backslash-n sequences, with one
-                    ' at the start, instead of CR/LF pairs.
-                    Dim strMessage As String = "\n" & strBody.Replace(vbCrLf, "\n")
+                    ' The web form receives one line break at the start and each CR/LF pair as one
+                    ' line break; frmWebView2 escapes them for the page script.
+                    Dim strMessage As String = vbLf & strBody.Replace(vbCrLf, vbLf)
 
                     Dim frm As New frmWebView2
                     frm.Init(strName, strEmail, strCcEmail, strCompany, strSubject, strMessage)

@@ -1,5 +1,25 @@
 Module modLanguage_Shared
 
+    ' The eight languages of the language table: their ids (the table's column "Lang" & id) and
+    ' their lower-case ISO 639-1 codes.
+    Public Const LANGUAGE_ID_EN_US_ENGLISH As Integer = 1033
+    Public Const LANGUAGE_ID_DE_DE_GERMAN As Integer = 1031
+    Public Const LANGUAGE_ID_FR_FR_FRENCH As Integer = 1036
+    Public Const LANGUAGE_ID_IT_IT_ITALIAN As Integer = 1040
+    Public Const LANGUAGE_ID_ES_ES_SPANISH As Integer = 1034
+    Public Const LANGUAGE_ID_TR_TR_TURKISH As Integer = 1055
+    Public Const LANGUAGE_ID_ZH_CN_CHINESE As Integer = 2052
+    Public Const LANGUAGE_ID_JA_JP_JAPANESE As Integer = 1041
+
+    Public Const ISO_ALPHA2_ENGLISH As String = "en"
+    Public Const ISO_ALPHA2_GERMAN As String = "de"
+    Public Const ISO_ALPHA2_FRENCH As String = "fr"
+    Public Const ISO_ALPHA2_ITALIAN As String = "it"
+    Public Const ISO_ALPHA2_SPANISH As String = "es"
+    Public Const ISO_ALPHA2_TURKISH As String = "tr"
+    Public Const ISO_ALPHA2_CHINESE As String = "zh"
+    Public Const ISO_ALPHA2_JAPANESE As String = "ja"
+
     ''' <summary>
     ''' Rebuilds cbList from scratch. It clears any bound source and items, collects every enabled
     ''' language found in the tblLang column captions into a new DataTable, binds it with Id as the

@@ -217,11 +217,10 @@ Module modWibuCmStick
 
 			Dim cmactreq = New CmActRequest
 			' VB array bounds are inclusive, so this buffer holds 261121 bytes. Option 25 fills it
-			' with the request, and the whole buffer, including any unused trailing bytes, is
-			' decoded as UTF-8.
+			' with the request, which is decoded as UTF-8 without the unused trailing zero bytes.
 			Dim act_container As Byte() = New Byte(261120) {}
 			If cmApi.CmActLicenseControl(hcmse, CType(25, CodeMeter.CmActLicenseControlOption), cmactreq, act_container) Then
-				Dim s As String = Encoding.UTF8.GetString(act_container, 0, act_container.Length)
+				Dim s As String = Encoding.UTF8.GetString(act_container, 0, act_container.Length).TrimEnd(ChrW(0))
 				' The append argument is False, so an existing file at this path is overwritten. A
 				' False result from the request call returns False without any message.
 				Dim sw As StreamWriter = New StreamWriter(LicenseRequestPathAndFilename, False, Encoding.UTF8)

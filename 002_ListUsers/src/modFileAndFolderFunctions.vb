@@ -233,7 +233,9 @@ Module modFileAndFolderFunctions
     Public Sub OpenFolder(Path As String)
         '----- Open a folder in Windows Explorer
         Try
-            Process.Start("explorer.exe", Path)
+            ' Quoted, so a path with spaces stays one argument; its closing backslash would escape
+            ' the quote where arguments are parsed by shell rules (Mono), so it is left off.
+            Process.Start("explorer.exe", """" & Path.TrimEnd("\"c) & """")
         Catch ex As Exception
             ErrorHandler("", MsgBoxStyle.OkOnly, True, True)
         End Try

@@ -58,7 +58,7 @@ Public Class ClipboardWizardTests
     <Fact>
     Public Sub MissingSettingsFileOpensWithNoStepsAndNoError()
         Dim frm As frmEmailMapiOcx = Nothing
-        Dim shown = DialogsShownDuring(Sub() frm = StartWizard(Path.Combine(TestFolder, "missing.xml")))
+        Dim shown = DialogsShownDuring(Sub() frm = StartWizard(Path.Combine(TestFolder, "missing.xml")), mainFormType:=GetType(frmEmailMapiOcx))
         Using frm
             Assert.Empty(shown)
             Assert.Same(frm.tpgOtherClientUsingClipboard, frm.TabControlAdv1.SelectedTab)

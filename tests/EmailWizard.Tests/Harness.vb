@@ -52,35 +52,6 @@ Friend Module Harness
     End Function
 
     ''' <summary>
-    ''' Closes each other window that opens while action runs (message boxes, dialogs) and returns
-    ''' the texts of their labels, one entry a window.
-    ''' </summary>
-    Public Function DialogsShownDuring(action As Action) As List(Of String)
-        Dim lst As New List(Of String)
-        Dim tmr As New Timer With {.Interval = 100}
-        Dim mainForms As List(Of Form) = Application.OpenForms.Cast(Of Form).ToList()
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                     If Not mainForms.Contains(f) AndAlso TypeOf f IsNot frmEmailMapiOcx AndAlso f.Visible Then
-                                         lst.Add(f.Text & ": " & String.Join(" ", LabelTexts(f)))
-                                         f.Close()
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            action()
-        Finally
-            tmr.Stop()
-        End Try
-        Return lst
-    End Function
-
-    Private Function LabelTexts(c As Control) As IEnumerable(Of String)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) If(TypeOf x Is Label AndAlso x.Text <> "", {x.Text}, LabelTexts(x)))
-    End Function
-
-    ''' <summary>
     ''' Runs EmailWizard.exe with the settings file, the stand-ins of stubs/bin on PATH (logging to
     ''' StubLog) and the stand-in mail client's Outbox. A window showing sWatchText gets Enter and
     ''' counts in nWatchTextShown. Returns the exit code.
@@ -100,14 +71,6 @@ Friend Module Harness
                 End If
             End While
             Return p.ExitCode
-        End Using
-    End Function
-
-    Private Function Xdotool(sArgs As String) As String
-        Using p As Process = Process.Start(New ProcessStartInfo("xdotool", sArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-            Dim s As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return s
         End Using
     End Function
 

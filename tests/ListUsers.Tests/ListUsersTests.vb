@@ -92,26 +92,21 @@ Public Class ListUsersProgramTests
         EnsureStarted()
         Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ListUsers.exe") & """ 3-1234567") With {.UseShellExecute = False}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' Windows with that name that this test process already shows are not the program's.
+        Dim sSearch As String = "search --onlyvisible --name ""^" & GetMsg(1077) & "$"""
+        Dim lstOthers As String() = Xdotool(sSearch).Split(ChrW(10))
         Using p As Process = Process.Start(psi)
-            Dim sButton As String = ""
-            While sButton = "" AndAlso Not p.HasExited
+            Dim sButton As String = Nothing
+            While sButton Is Nothing AndAlso Not p.HasExited
                 Threading.Thread.Sleep(500)
-                sButton = Xdotool("search --onlyvisible --name ""^" & GetMsg(1077) & "$""").Trim()
+                sButton = Xdotool(sSearch).Split(ChrW(10)).FirstOrDefault(Function(w) w <> "" AndAlso Not lstOthers.Contains(w))
             End While
             ' The list is filled while the window opens: the click waits until it stands.
             Threading.Thread.Sleep(3000)
-            Xdotool("mousemove --window " & sButton.Split(ChrW(10)).Last() & " 10 10 click 1")
+            Xdotool("mousemove --window " & sButton & " 10 10 click 1")
             Assert.True(p.WaitForExit(20000))
             Assert.Equal(0, p.ExitCode)
         End Using
     End Sub
-
-    Private Function Xdotool(sArgs As String) As String
-        Using p As Process = Process.Start(New ProcessStartInfo("xdotool", sArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-            Dim s As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return s
-        End Using
-    End Function
 
 End Class
