@@ -1407,15 +1407,20 @@ Namespace Syncfusion.Grouping
         End Function
     End Class
 
-    ''' <summary>The sorted or the grouped columns of a table descriptor, in order.</summary>
-    Public Class SortColumnDescriptorCollection
-        Implements IEnumerable(Of SortColumnDescriptor)
+    ''' <summary>
+    ''' Descriptors kept in order and found by name (in any case); each change to the list calls
+    ''' the owner's change handler.
+    ''' </summary>
+    Public MustInherit Class NamedDescriptorCollection(Of T)
+        Implements IEnumerable(Of T)
 
-        Private ReadOnly m_Items As New List(Of SortColumnDescriptor)
+        Friend ReadOnly m_Items As New List(Of T)
         Private ReadOnly m_Changed As Action
+        Private ReadOnly m_NameOf As Func(Of T, String)
 
-        Friend Sub New(changed As Action)
+        Friend Sub New(changed As Action, getName As Func(Of T, String))
             m_Changed = changed
+            m_NameOf = getName
         End Sub
 
         Friend Sub OnChanged()
@@ -1428,13 +1433,14 @@ Namespace Syncfusion.Grouping
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(index As Integer) As SortColumnDescriptor
+        Default Public ReadOnly Property Item(index As Integer) As T
             Get
                 Return m_Items(index)
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(name As String) As SortColumnDescriptor
+        ''' <summary>The named descriptor, or Nothing.</summary>
+        Default Public ReadOnly Property Item(name As String) As T
             Get
                 Dim i As Integer = IndexOf(name)
                 Return If(i >= 0, m_Items(i), Nothing)
@@ -1443,7 +1449,7 @@ Namespace Syncfusion.Grouping
 
         Public Function IndexOf(name As String) As Integer
             For i As Integer = 0 To m_Items.Count - 1
-                If String.Equals(m_Items(i).Name, name, StringComparison.OrdinalIgnoreCase) Then Return i
+                If String.Equals(m_NameOf(m_Items(i)), name, StringComparison.OrdinalIgnoreCase) Then Return i
             Next
             Return -1
         End Function
@@ -1452,27 +1458,19 @@ Namespace Syncfusion.Grouping
             Return IndexOf(name) >= 0
         End Function
 
-        Public Function Add(name As String) As Integer
-            Return Add(New SortColumnDescriptor(name))
-        End Function
-
-        Public Function Add(name As String, direction As ListSortDirection) As Integer
-            Return Add(New SortColumnDescriptor(name, direction))
-        End Function
-
-        Public Function Add(descriptor As SortColumnDescriptor) As Integer
-            Dim i As Integer = IndexOf(descriptor.Name)
+        ''' <summary>Adds the descriptor at index (at the end when -1) unless its name is there.</summary>
+        Friend Function AddItem(descriptor As T, Optional index As Integer = -1) As Integer
+            Dim i As Integer = IndexOf(m_NameOf(descriptor))
             If i >= 0 Then Return i
-            descriptor.m_Owner = Me
-            m_Items.Add(descriptor)
+            i = If(index < 0, m_Items.Count, Math.Min(index, m_Items.Count))
+            m_Items.Insert(i, descriptor)
             m_Changed()
-            Return m_Items.Count - 1
+            Return i
         End Function
 
-        Public Sub Remove(name As String)
+        Public Overridable Sub Remove(name As String)
             Dim i As Integer = IndexOf(name)
             If i < 0 Then Return
-            m_Items(i).m_Owner = Nothing
             m_Items.RemoveAt(i)
             m_Changed()
         End Sub
@@ -1483,18 +1481,45 @@ Namespace Syncfusion.Grouping
             m_Changed()
         End Sub
 
-        ''' <summary>Drops the columns keep fails for (without raising a change).</summary>
+        ''' <summary>Drops the descriptors keep fails for (without raising a change).</summary>
         Friend Sub Prune(keep As Func(Of String, Boolean))
-            m_Items.RemoveAll(Function(d) Not keep(d.Name))
+            m_Items.RemoveAll(Function(d) Not keep(m_NameOf(d)))
         End Sub
 
-        Public Function GetEnumerator() As IEnumerator(Of SortColumnDescriptor) Implements IEnumerable(Of SortColumnDescriptor).GetEnumerator
-            Return New List(Of SortColumnDescriptor)(m_Items).GetEnumerator()
+        Public Function GetEnumerator() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
+            Return New List(Of T)(m_Items).GetEnumerator()
         End Function
 
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return GetEnumerator()
         End Function
+    End Class
+
+    ''' <summary>The sorted or the grouped columns of a table descriptor, in order.</summary>
+    Public Class SortColumnDescriptorCollection
+        Inherits NamedDescriptorCollection(Of SortColumnDescriptor)
+
+        Friend Sub New(changed As Action)
+            MyBase.New(changed, Function(d) d.Name)
+        End Sub
+
+        Public Function Add(name As String) As Integer
+            Return Add(New SortColumnDescriptor(name))
+        End Function
+
+        Public Function Add(name As String, direction As ListSortDirection) As Integer
+            Return Add(New SortColumnDescriptor(name, direction))
+        End Function
+
+        Public Function Add(descriptor As SortColumnDescriptor) As Integer
+            If Not Contains(descriptor.Name) Then descriptor.m_Owner = Me
+            Return AddItem(descriptor)
+        End Function
+
+        Public Overrides Sub Remove(name As String)
+            If Contains(name) Then Item(name).m_Owner = Nothing
+            MyBase.Remove(name)
+        End Sub
     End Class
 
 End Namespace
@@ -1761,81 +1786,22 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
 
     ''' <summary>All columns of the bound table, by name or position.</summary>
     Public Class GridColumnDescriptorCollection
-        Implements IEnumerable(Of GridColumnDescriptor)
+        Inherits Global.Syncfusion.Grouping.NamedDescriptorCollection(Of GridColumnDescriptor)
 
-        Private ReadOnly m_Items As New List(Of GridColumnDescriptor)
         Private ReadOnly m_Owner As GridTableDescriptor
 
         Friend Sub New(owner As GridTableDescriptor)
+            MyBase.New(AddressOf owner.OnChanged, Function(c) c.Name)
             m_Owner = owner
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_Items.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As GridColumnDescriptor
-            Get
-                Return m_Items(index)
-            End Get
-        End Property
-
-        ''' <summary>The named column, or Nothing.</summary>
-        Default Public ReadOnly Property Item(name As String) As GridColumnDescriptor
-            Get
-                Dim i As Integer = IndexOf(name)
-                Return If(i >= 0, m_Items(i), Nothing)
-            End Get
-        End Property
-
-        Public Function IndexOf(name As String) As Integer
-            For i As Integer = 0 To m_Items.Count - 1
-                If String.Equals(m_Items(i).Name, name, StringComparison.OrdinalIgnoreCase) Then Return i
-            Next
-            Return -1
-        End Function
-
-        Public Function Contains(name As String) As Boolean
-            Return IndexOf(name) >= 0
-        End Function
 
         Public Function Add(name As String) As Integer
             Return Add(New GridColumnDescriptor(name))
         End Function
 
         Public Function Add(column As GridColumnDescriptor) As Integer
-            Dim i As Integer = IndexOf(column.Name)
-            If i >= 0 Then Return i
-            column.m_Owner = m_Owner
-            m_Items.Add(column)
-            m_Owner.OnChanged()
-            Return m_Items.Count - 1
-        End Function
-
-        Public Sub Remove(name As String)
-            Dim i As Integer = IndexOf(name)
-            If i < 0 Then Return
-            m_Items.RemoveAt(i)
-            m_Owner.OnChanged()
-        End Sub
-
-        Public Sub Clear()
-            m_Items.Clear()
-            m_Owner.OnChanged()
-        End Sub
-
-        Friend Sub Prune(keep As Func(Of String, Boolean))
-            m_Items.RemoveAll(Function(c) Not keep(c.Name))
-        End Sub
-
-        Public Function GetEnumerator() As IEnumerator(Of GridColumnDescriptor) Implements IEnumerable(Of GridColumnDescriptor).GetEnumerator
-            Return New List(Of GridColumnDescriptor)(m_Items).GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return GetEnumerator()
+            If Not Contains(column.Name) Then column.m_Owner = m_Owner
+            Return AddItem(column)
         End Function
     End Class
 
@@ -1854,86 +1820,23 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
 
     ''' <summary>The shown columns, in the order shown.</summary>
     Public Class GridVisibleColumnDescriptorCollection
-        Implements IEnumerable(Of GridVisibleColumnDescriptor)
-
-        Private ReadOnly m_Items As New List(Of GridVisibleColumnDescriptor)
-        Private ReadOnly m_Owner As GridTableDescriptor
+        Inherits Global.Syncfusion.Grouping.NamedDescriptorCollection(Of GridVisibleColumnDescriptor)
 
         Friend Sub New(owner As GridTableDescriptor)
-            m_Owner = owner
+            MyBase.New(AddressOf owner.OnChanged, Function(c) c.Name)
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_Items.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As GridVisibleColumnDescriptor
-            Get
-                Return m_Items(index)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(name As String) As GridVisibleColumnDescriptor
-            Get
-                Dim i As Integer = IndexOf(name)
-                Return If(i >= 0, m_Items(i), Nothing)
-            End Get
-        End Property
-
-        Public Function IndexOf(name As String) As Integer
-            For i As Integer = 0 To m_Items.Count - 1
-                If String.Equals(m_Items(i).Name, name, StringComparison.OrdinalIgnoreCase) Then Return i
-            Next
-            Return -1
-        End Function
-
-        Public Function IndexOf(column As GridVisibleColumnDescriptor) As Integer
+        Public Overloads Function IndexOf(column As GridVisibleColumnDescriptor) As Integer
             Return m_Items.IndexOf(column)
         End Function
 
-        Public Function Contains(name As String) As Boolean
-            Return IndexOf(name) >= 0
-        End Function
-
         Public Function Add(name As String) As Integer
-            Dim i As Integer = IndexOf(name)
-            If i >= 0 Then Return i
-            m_Items.Add(New GridVisibleColumnDescriptor(name))
-            m_Owner.OnChanged()
-            Return m_Items.Count - 1
+            Return AddItem(New GridVisibleColumnDescriptor(name))
         End Function
 
         Public Sub Insert(index As Integer, name As String)
-            If Contains(name) Then Return
-            m_Items.Insert(Math.Max(0, Math.Min(index, m_Items.Count)), New GridVisibleColumnDescriptor(name))
-            m_Owner.OnChanged()
+            AddItem(New GridVisibleColumnDescriptor(name), Math.Max(0, index))
         End Sub
-
-        Public Sub Remove(name As String)
-            Dim i As Integer = IndexOf(name)
-            If i < 0 Then Return
-            m_Items.RemoveAt(i)
-            m_Owner.OnChanged()
-        End Sub
-
-        Public Sub Clear()
-            m_Items.Clear()
-            m_Owner.OnChanged()
-        End Sub
-
-        Friend Sub Prune(keep As Func(Of String, Boolean))
-            m_Items.RemoveAll(Function(c) Not keep(c.Name))
-        End Sub
-
-        Public Function GetEnumerator() As IEnumerator(Of GridVisibleColumnDescriptor) Implements IEnumerable(Of GridVisibleColumnDescriptor).GetEnumerator
-            Return New List(Of GridVisibleColumnDescriptor)(m_Items).GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return GetEnumerator()
-        End Function
     End Class
 
     ''' <summary>
