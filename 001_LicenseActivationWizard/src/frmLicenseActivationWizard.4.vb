@@ -150,7 +150,8 @@ Partial Public Class frmLicenseActivationWizard
             'Feature Set:
             If bFeatureSetListsLoaded Then
                 ' On later calls the saved feature set is not read again. The current radio choice
-                ' is kept, except that a stick firm code always forces the standard group.
+                ' is kept, except that a stick firm code always forces the standard group, as it
+                ' does after the saved feature set on the first call.
                 If IsCmStickFirmCode(WibuFirmCode) Then
                     rbStandardVersions.Checked = True
                 End If
@@ -166,15 +167,16 @@ Partial Public Class frmLicenseActivationWizard
                     SetComboSelectedItemGivenTag(cbEducationVersionFeatureSet, FeatureSet)
                     SetComboSelectedItemGivenTag(cbStandardVersionFeatureSet, FeatureSet)
                     SetComboSelectedItemGivenTag(cbManufacturerVersionFeatureSet, FeatureSet)
-                    rbTrialVersions.Checked = (cbTrialVersionFeatureSet.SelectedIndex >= 0)
-                    rbEducationVersions.Checked = (cbEducationVersionFeatureSet.SelectedIndex >= 0)
-                    rbStandardVersions.Checked = (cbStandardVersionFeatureSet.SelectedIndex >= 0)
-                    rbManufacturerVersions.Checked = (cbManufacturerVersionFeatureSet.SelectedIndex >= 0)
+                    rbTrialVersions.Checked = (GetComboSelectedItemTag(cbTrialVersionFeatureSet, "") = FeatureSet)
+                    rbEducationVersions.Checked = (GetComboSelectedItemTag(cbEducationVersionFeatureSet, "") = FeatureSet)
+                    rbStandardVersions.Checked = (GetComboSelectedItemTag(cbStandardVersionFeatureSet, "") = FeatureSet)
+                    rbManufacturerVersions.Checked = (GetComboSelectedItemTag(cbManufacturerVersionFeatureSet, "") = FeatureSet)
                 ElseIf IsCmActFirmCode(WibuFirmCode) Then
                     rbTrialVersions.Checked = True
                 Else
                     rbStandardVersions.Checked = True
                 End If
+                If IsCmStickFirmCode(WibuFirmCode) Then rbStandardVersions.Checked = True
                 ' This is set after the first full pass, so the registry's feature set is applied
                 ' only once per form instance.
                 bFeatureSetListsLoaded = True

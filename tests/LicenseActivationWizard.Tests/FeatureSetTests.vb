@@ -30,6 +30,24 @@ Public Class FeatureSetTests
     End Sub
 
     <Fact>
+    Public Sub SavedTrialComesBackCheckedButADongleStillNeedsAStandardVersion()
+        Using frm As frmLicenseActivationWizard = StartWizard()
+            GoToFeatureSets(frm, False)
+            ChooseFeatureSet(frm, frm.rbTrialVersions, frm.cbTrialVersionFeatureSet, "004")
+            frm.btnClose.PerformClick()
+        End Using
+        Using frm As frmLicenseActivationWizard = StartWizard(Nothing, False)
+            GoToFeatureSets(frm, False)
+            Assert.True(frm.rbTrialVersions.Checked)
+        End Using
+        Using frm As frmLicenseActivationWizard = StartWizard(Nothing, False)
+            GoToFeatureSets(frm, True)
+            Assert.True(frm.rbStandardVersions.Checked)
+            Assert.Equal({VerConfig.DisplayName & ": " & GetMsg(1587)}, ClickNext(frm))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AdvancedAndProGoToTheLicenceLocationTheOthersToTheContactPage()
         Using frm As frmLicenseActivationWizard = StartWizard()
             GoToFeatureSets(frm, False)
