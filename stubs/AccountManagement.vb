@@ -82,48 +82,10 @@ Namespace System.DirectoryServices.AccountManagement
     End Class
 
     Public Class PrincipalCollection
-        Implements ICollection(Of Principal)
-
         Private ReadOnly items As New List(Of Principal)
 
-        Public ReadOnly Property Count As Integer Implements ICollection(Of Principal).Count
-            Get
-                Return items.Count
-            End Get
-        End Property
-
-        Public ReadOnly Property IsReadOnly As Boolean Implements ICollection(Of Principal).IsReadOnly
-            Get
-                Return False
-            End Get
-        End Property
-
-        Public Sub Add(item As Principal) Implements ICollection(Of Principal).Add
-            items.Add(item)
-        End Sub
-
-        Public Sub Clear() Implements ICollection(Of Principal).Clear
-            items.Clear()
-        End Sub
-
-        Public Function Contains(item As Principal) As Boolean Implements ICollection(Of Principal).Contains
+        Public Function Contains(item As Principal) As Boolean
             Return items.Contains(item)
-        End Function
-
-        Public Sub CopyTo(array() As Principal, arrayIndex As Integer) Implements ICollection(Of Principal).CopyTo
-            items.CopyTo(array, arrayIndex)
-        End Sub
-
-        Public Function Remove(item As Principal) As Boolean Implements ICollection(Of Principal).Remove
-            Return items.Remove(item)
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator(Of Principal) Implements IEnumerable(Of Principal).GetEnumerator
-            Return items.GetEnumerator()
-        End Function
-
-        Private Function GetEnumeratorUntyped() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return items.GetEnumerator()
         End Function
     End Class
 

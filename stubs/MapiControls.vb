@@ -27,9 +27,7 @@ Namespace MSMAPI
 
         Public Property SessionID As Integer
         Public Property DownLoadMail As Boolean = True
-        Public Property LogonUI As Boolean = True
         Public Property UserName As String = ""
-        Public Property Password As String = ""
 
         Public Sub SignOn()
             If String.IsNullOrEmpty(OutboxFolder()) Then

@@ -27,23 +27,6 @@ Namespace Syncfusion.Windows.Forms
 
 End Namespace
 
-Namespace Syncfusion.Drawing
-
-    ''' <summary>A cell background: only its solid colour is kept.</summary>
-    Public Class BrushInfo
-        Public Sub New()
-        End Sub
-
-        Public Sub New(color As Color)
-            BackColor = color
-        End Sub
-
-        Public Property BackColor As Color
-        Public Property ForeColor As Color
-    End Class
-
-End Namespace
-
 Namespace Syncfusion.Windows.Forms.Grid
 
     Public Enum GridShowButtons
@@ -152,15 +135,6 @@ Namespace Syncfusion.Windows.Forms.Grid
             m_Underline = font.Underline
             m_Strikeout = font.Strikeout
         End Sub
-
-        Public Property Facename As String
-            Get
-                Return If(m_Facename, "")
-            End Get
-            Set(value As String)
-                m_Facename = value
-            End Set
-        End Property
 
         Public Property Size As Single
             Get
@@ -340,10 +314,6 @@ Namespace Syncfusion.Windows.Forms.Grid
             Return m_Values.ContainsKey(name)
         End Function
 
-        Public Sub ResetValue(name As String)
-            m_Values.Remove(name)
-        End Sub
-
         Public ReadOnly Property IsEmpty As Boolean
             Get
                 Return m_Values.Count = 0
@@ -402,15 +372,6 @@ Namespace Syncfusion.Windows.Forms.Grid
             End Get
             Set(value As Color)
                 SetStyleValue("TextColor", value)
-            End Set
-        End Property
-
-        Public Property Interior As Global.Syncfusion.Drawing.BrushInfo
-            Get
-                Return New Global.Syncfusion.Drawing.BrushInfo(BackColor)
-            End Get
-            Set(value As Global.Syncfusion.Drawing.BrushInfo)
-                If value Is Nothing Then ResetValue("BackColor") Else BackColor = value.BackColor
             End Set
         End Property
 
@@ -609,12 +570,6 @@ Namespace Syncfusion.Windows.Forms.Grid
         Public ReadOnly Property Bottom As Integer
         Public ReadOnly Property Right As Integer
 
-        Public ReadOnly Property IsCells As Boolean
-            Get
-                Return RangeType = GridRangeInfoType.Cells
-            End Get
-        End Property
-
         Public ReadOnly Property IsRows As Boolean
             Get
                 Return RangeType = GridRangeInfoType.Rows
@@ -667,12 +622,6 @@ Namespace Syncfusion.Windows.Forms.Grid
             Return New GridRangeInfo(GridRangeInfoType.Table, 0, 0, 0, 0)
         End Function
 
-        Public Shared ReadOnly Property Empty As GridRangeInfo
-            Get
-                Return New GridRangeInfo(GridRangeInfoType.Empty, 0, 0, 0, 0)
-            End Get
-        End Property
-
         Public Overrides Function ToString() As String
             Return RangeType.ToString() & "(" & Top & "," & Left & "," & Bottom & "," & Right & ")"
         End Function
@@ -681,11 +630,6 @@ Namespace Syncfusion.Windows.Forms.Grid
     ''' <summary>A list of ranges.</summary>
     Public Class GridRangeInfoList
         Inherits System.Collections.ObjectModel.Collection(Of GridRangeInfo)
-
-        Public Function ActiveRange() As GridRangeInfo
-            If Count = 0 Then Return GridRangeInfo.Empty
-            Return Item(Count - 1)
-        End Function
     End Class
 
     ''' <summary>The selected ranges of a grid.</summary>
@@ -716,16 +660,10 @@ Namespace Syncfusion.Windows.Forms.Grid
             m_Ranges.Add(range)
             If m_Changed IsNot Nothing Then m_Changed()
         End Sub
-
-        Public Sub SelectRange(range As GridRangeInfo, [select] As Boolean)
-            If [select] Then Add(range) Else m_Ranges.Remove(range)
-        End Sub
     End Class
 
     ''' <summary>The current cell of a grid.</summary>
     Public Class GridCurrentCell
-        Private m_Row As Integer
-        Private m_Col As Integer
         Private ReadOnly m_GetRow As Func(Of Integer)
         Private ReadOnly m_GetCol As Func(Of Integer)
 
@@ -739,22 +677,15 @@ Namespace Syncfusion.Windows.Forms.Grid
 
         Public ReadOnly Property RowIndex As Integer
             Get
-                If m_GetRow IsNot Nothing Then Return m_GetRow()
-                Return m_Row
+                Return If(m_GetRow Is Nothing, 0, m_GetRow())
             End Get
         End Property
 
         Public ReadOnly Property ColIndex As Integer
             Get
-                If m_GetCol IsNot Nothing Then Return m_GetCol()
-                Return m_Col
+                Return If(m_GetCol Is Nothing, 0, m_GetCol())
             End Get
         End Property
-
-        Public Sub MoveTo(rowIndex As Integer, colIndex As Integer)
-            m_Row = rowIndex
-            m_Col = colIndex
-        End Sub
     End Class
 
     ''' <summary>Row heights or column widths by index; a grid's own or computed by its owner.</summary>
@@ -964,12 +895,6 @@ Namespace Syncfusion.Grouping
 
         Public MustOverride ReadOnly Property Kind As DisplayElementKind
 
-        Public ReadOnly Property ParentTable As Global.Syncfusion.Windows.Forms.Grid.Grouping.GridTable
-            Get
-                Return m_Table
-            End Get
-        End Property
-
         Public Overridable ReadOnly Property ParentGroup As Group
             Get
                 Return Nothing
@@ -979,18 +904,6 @@ Namespace Syncfusion.Grouping
         Public ReadOnly Property IsRecord As Boolean
             Get
                 Return Kind = DisplayElementKind.Record
-            End Get
-        End Property
-
-        Public ReadOnly Property IsCaption As Boolean
-            Get
-                Return Kind = DisplayElementKind.Caption
-            End Get
-        End Property
-
-        Public ReadOnly Property IsColumnHeader As Boolean
-            Get
-                Return Kind = DisplayElementKind.ColumnHeader
             End Get
         End Property
 
@@ -1088,24 +1001,6 @@ Namespace Syncfusion.Grouping
                 SetValue(fieldName, value)
             End Set
         End Property
-
-        ''' <summary>The bound data row.</summary>
-        Public Function GetData() As Object
-            Return m_Row
-        End Function
-
-        Public Function IsSelected() As Boolean
-            Return m_Table.SelectedRecords.Contains(Me)
-        End Function
-
-        Public Function IsCurrent() As Boolean
-            Return m_Table.CurrentRecord Is Me
-        End Function
-
-        Public Function SetCurrent() As Boolean
-            m_Table.CurrentRecord = Me
-            Return True
-        End Function
     End Class
 
     ''' <summary>A group: the records sharing one value of a grouped column, or the whole table.</summary>
@@ -1950,14 +1845,6 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
             End Get
         End Property
 
-        ''' <summary>The group holding the whole table.</summary>
-        Public ReadOnly Property TopLevelGroup As Global.Syncfusion.Grouping.Group
-            Get
-                EnsureBuilt()
-                Return m_Root
-            End Get
-        End Property
-
         ''' <summary>The current record; setting it expands the groups that hold it.</summary>
         Public Property CurrentRecord As Global.Syncfusion.Grouping.Record
             Get
@@ -1973,12 +1860,6 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
         Public Sub ExpandAllGroups()
             m_Expanded.Clear()
             m_DefaultExpanded = True
-            InvalidateLayout()
-        End Sub
-
-        Public Sub CollapseAllGroups()
-            m_Expanded.Clear()
-            m_DefaultExpanded = False
             InvalidateLayout()
         End Sub
 

@@ -73,13 +73,6 @@ Namespace Microsoft.Web.WebView2.WinForms
             Controls.Add(m_Address)
         End Sub
 
-        ''' <summary>The page fields set so far, by element id.</summary>
-        Public ReadOnly Property PageFields As IReadOnlyDictionary(Of String, String)
-            Get
-                Return m_Fields
-            End Get
-        End Property
-
         Public Property Source As Uri
             Get
                 Return m_Source

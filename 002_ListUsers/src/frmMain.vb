@@ -259,7 +259,7 @@ Public Class frmMain
                                         If arrBoxEntries(ofic1).ProductCode = CmGBPrCode AndAlso MaxUserCount > 0 Then
                                             Dim FreeUserCount As Integer = GetCmStickNetworkFreeUsers(arrBoxInfo(ofic).BoxMask, arrBoxInfo(ofic).SerialNumber, nFirmCode, CmGBPrCode)
                                             Dim nUsers As Integer = 0
-                                            Dim FeatureMap As UInt32
+                                            Dim FeatureMap As UInt32 = arrBoxEntries(ofic1).FeatureMap
                                             Dim strFsName As String = ""
                                             For Each itm In arrNetUsers
                                                 ' A user belongs to this group only if the box mask,

@@ -33,7 +33,8 @@ Public Class ListUsersTests
             Assert.Equal({"130-1000321    ", "3-1234567 1 4,9 anna 127.0.0.1", "3-1234567 2 7 ben 127.0.0.1", "3-2345678 1 12 carol 127.0.0.1"}, Rows(frm).OrderBy(Function(s) s))
             Dim lstCaptions = Captions(frm)
             Assert.Contains("SERVOsoft v4 DGLPRO   [DGL SN: 3-1234567]     Max. users: 5   Free: 2 (in use)", lstCaptions)
-            Assert.Contains("SERVOsoft v4 ACTLITE   [ACT SN: 130-1000321]     Max. users: 3   Free: 3", lstCaptions)
+            ' The activation container has no users and comes after the dongles that have: its own feature set.
+            Assert.Contains("SERVOsoft v4 ACTADVANCED   [ACT SN: 130-1000321]     Max. users: 3   Free: 3", lstCaptions)
             Assert.Equal(3, lstCaptions.Count)
             Assert.Equal("anna", frm.ggcList.Table.CurrentRecord.GetValue("UserName"))
             Assert.Equal("anna", frm.ggcList.Table.SelectedRecords.Cast(Of SelectedRecord).Single().Record.GetValue("UserName"))
@@ -87,20 +88,26 @@ End Class
 
 Public Class ListUsersProgramTests
 
-    <Fact>
-    Public Sub CloseEndsTheProgram()
+    ''' <summary>Also with a mask-serial that fits no box (taken as none): the start still labels the window.</summary>
+    <Theory>
+    <InlineData("3-1234567")>
+    <InlineData("70000-1")>
+    Public Sub CloseEndsTheProgram(sMaskSerial As String)
         EnsureStarted()
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ListUsers.exe") & """ 3-1234567") With {.UseShellExecute = False}
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ListUsers.exe") & """ " & sMaskSerial) With {.UseShellExecute = False}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         ' Windows with that name that this test process already shows are not the program's.
         Dim sSearch As String = "search --onlyvisible --name ""^" & GetMsg(1077) & "$"""
         Dim lstOthers As String() = Xdotool(sSearch).Split(ChrW(10))
         Using p As Process = Process.Start(psi)
             Dim sButton As String = Nothing
-            While sButton Is Nothing AndAlso Not p.HasExited
+            Dim dtGiveUp As Date = Now.AddSeconds(60)
+            While sButton Is Nothing AndAlso Not p.HasExited AndAlso Now < dtGiveUp
                 Threading.Thread.Sleep(500)
                 sButton = Xdotool(sSearch).Split(ChrW(10)).FirstOrDefault(Function(w) w <> "" AndAlso Not lstOthers.Contains(w))
             End While
+            If sButton Is Nothing AndAlso Not p.HasExited Then p.Kill()
+            Assert.NotNull(sButton)
             ' The list is filled while the window opens: the click waits until it stands.
             Threading.Thread.Sleep(3000)
             Xdotool("mousemove --window " & sButton & " 10 10 click 1")

@@ -29,12 +29,14 @@ Namespace My
                 End With
 
                 ' The container in use is the optional command-line argument "mask-serial" (e.g.
-                ' 3-1234567); without it, serial 0 means that none is in use.
+                ' 3-1234567); without it, or when it does not fit a box mask and serial, serial 0
+                ' means that none is in use.
                 WibuUsedBoxInfo = New CodeMeter.CmBoxInfo
                 Dim sMaskSerial() As String = Command().Trim().Split("-"c)
-                If sMaskSerial.Length = 2 AndAlso IsNumeric(sMaskSerial(0)) AndAlso IsNumeric(sMaskSerial(1)) Then
-                    WibuUsedBoxInfo.BoxMask = CUShort(sMaskSerial(0))
-                    WibuUsedBoxInfo.SerialNumber = CUInt(sMaskSerial(1))
+                Dim nMask As UShort, nSerial As UInteger
+                If sMaskSerial.Length = 2 AndAlso UShort.TryParse(sMaskSerial(0), nMask) AndAlso UInteger.TryParse(sMaskSerial(1), nSerial) Then
+                    WibuUsedBoxInfo.BoxMask = nMask
+                    WibuUsedBoxInfo.SerialNumber = nSerial
                 End If
 
                 ' Loads the options and the language table, after every folder path is set.
