@@ -256,6 +256,60 @@ Module modFileAndFolderFunctions
     End Function
 
     ''' <summary>
+    ''' The start's first folders: the program folder (AppLocation) and the language folder in it.
+    ''' </summary>
+    Public Sub SetProgramLocation()
+        With ProgramFolders
+
+            .AppLocation = System.AppDomain.CurrentDomain.BaseDirectory()
+
+            'when running program in Visual Studio remove "bin\debug" from application location
+            If Strings.Right(.AppLocation, Len("bin\Debug\")) = "bin\Debug\" Then
+                .AppLocation = Strings.Left(.AppLocation, Len(.AppLocation) - Len("bin\Debug\"))
+            ElseIf Strings.Right(.AppLocation, Len("bin\Release\")) = "bin\Release\" Then
+                .AppLocation = Strings.Left(.AppLocation, Len(.AppLocation) - Len("bin\Release\"))
+            End If
+
+            ' Every later path is built by plain concatenation, so AppLocation must end
+            ' with a backslash.
+            If Not .AppLocation.EndsWith("\") Then .AppLocation &= "\"
+            .LanguageLocation = .AppLocation & "Language\"
+
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' The start's data folders, after SetProgramLocation; creates those the program writes into.
+    ''' </summary>
+    Public Sub SetProgramDataFolders()
+        With ProgramFolders
+
+            ' On the development PC, shared data and documents both point at the program
+            ' folder.
+            If bRunningOnDevPC Then
+                .AppDataCommon = .AppLocation
+                .MyDocuments = .AppLocation
+            Else
+                .AppDataCommon = GetAppCommonDataPath(False)
+                .MyDocuments = GetAppCommonDataPath(True)
+            End If
+
+            ' These subfolders are built from MyDocuments, so they must be set after the
+            ' branch above.
+            .TempLocation = .MyDocuments & "Temp\"
+            .ErrorLogsLocation = .MyDocuments & "ErrorLogs\"
+            .UserConfigMyDocs = .MyDocuments & "UserConfig\"
+            .ProgramOptions.GeneralPathAndFilename = .UserConfigMyDocs & "ProgramOptionsGeneral.xml"
+
+            ' Nothing else creates the folders that the jobs write into.
+            For Each sFolder As String In {.TempLocation, .ErrorLogsLocation, .UserConfigMyDocs}
+                IO.Directory.CreateDirectory(sFolder)
+            Next
+
+        End With
+    End Sub
+
+    ''' <summary>
     ''' Returns 0 for a missing file or on error, so 0 does not prove the file is empty.
     ''' </summary>
     Public Function GetFileSize(PathAndFilename As String, FileSizeUnits As eFileSizeUnits) As Long

@@ -25,55 +25,16 @@ Namespace My
                 bRunningOnDevPC = IsRunningOnDevPC()
                 GetWindowsDpiSetting()
 
-                With ProgramFolders
-
-                    .AppLocation = System.AppDomain.CurrentDomain.BaseDirectory()
-
-                    'when running program in Visual Studio remove "bin\debug" from application location
-                    If Strings.Right(.AppLocation, Len("bin\Debug\")) = "bin\Debug\" Then
-                        .AppLocation = Strings.Left(.AppLocation, Len(.AppLocation) - Len("bin\Debug\"))
-                    ElseIf Strings.Right(.AppLocation, Len("bin\Release\")) = "bin\Release\" Then
-                        .AppLocation = Strings.Left(.AppLocation, Len(.AppLocation) - Len("bin\Release\"))
-                    End If
-
-                    ' Every later path is built by plain concatenation, so AppLocation must end
-                    ' with a backslash.
-                    If Not .AppLocation.EndsWith("\") Then .AppLocation &= "\"
-                    .LanguageLocation = .AppLocation & "Language\"
-
-                End With
+                SetProgramLocation()
 
                 ' The whole raw command-line text is the path of the settings file that the
                 ' program opening the wizard hands it.
                 Call GetWizardConfigFromSettingsFile(Command())
 
 
-                With ProgramFolders
-
-                    ' On the development PC, shared data and documents both point at the program
-                    ' folder.
-                    If bRunningOnDevPC Then
-                        .AppDataCommon = .AppLocation
-                        .MyDocuments = .AppLocation
-                    Else
-                        .AppDataCommon = GetAppCommonDataPath(False)
-                        .MyDocuments = GetAppCommonDataPath(True)
-                    End If
-
-                    ' These subfolders are built from MyDocuments, so they must be set after the
-                    ' branch above.
-                    .TempLocation = .MyDocuments & "Temp\"
-                    .ErrorLogsLocation = .MyDocuments & "ErrorLogs\"
-                    .UserConfigMyDocs = .MyDocuments & "UserConfig\"
-                    .ProgramOptions.GeneralPathAndFilename = .UserConfigMyDocs & "ProgramOptionsGeneral.xml"
-                    .LicenseLocation = .AppDataCommon & "License\"
-
-                    ' Nothing else creates the folders that the jobs write into.
-                    For Each sFolder As String In {.TempLocation, .ErrorLogsLocation, .UserConfigMyDocs, .LicenseLocation & "Request\"}
-                        IO.Directory.CreateDirectory(sFolder)
-                    Next
-
-                End With
+                SetProgramDataFolders()
+                ProgramFolders.LicenseLocation = ProgramFolders.AppDataCommon & "License\"
+                IO.Directory.CreateDirectory(ProgramFolders.LicenseLocation & "Request\")
 
                 ' Called only after every folder path has been assigned.
                 SetVerConfig()

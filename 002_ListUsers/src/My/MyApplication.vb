@@ -8,25 +8,8 @@ Namespace My
 
                 GetWindowsDpiSetting()
 
-                With ProgramFolders
-
-                    .AppLocation = System.AppDomain.CurrentDomain.BaseDirectory()
-                    If Not .AppLocation.EndsWith("\") Then .AppLocation &= "\"
-                    .LanguageLocation = .AppLocation & "Language\"
-
-                    .AppDataCommon = GetAppCommonDataPath(False)
-                    .MyDocuments = GetAppCommonDataPath(True)
-                    .TempLocation = .MyDocuments & "Temp\"
-                    .ErrorLogsLocation = .MyDocuments & "ErrorLogs\"
-                    .UserConfigMyDocs = .MyDocuments & "UserConfig\"
-                    .ProgramOptions.GeneralPathAndFilename = .UserConfigMyDocs & "ProgramOptionsGeneral.xml"
-
-                    ' Nothing else creates the folders that the program writes into.
-                    For Each sFolder As String In {.TempLocation, .ErrorLogsLocation, .UserConfigMyDocs}
-                        IO.Directory.CreateDirectory(sFolder)
-                    Next
-
-                End With
+                SetProgramLocation()
+                SetProgramDataFolders()
 
                 ' The container in use is the optional command-line argument "mask-serial" (e.g.
                 ' 3-1234567); without it, or when it does not fit a box mask and serial, serial 0

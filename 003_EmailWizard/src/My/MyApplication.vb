@@ -25,23 +25,7 @@ Namespace My
                 bRunningOnDevPC = IsRunningOnDevPC()
                 GetWindowsDpiSetting()
 
-                With ProgramFolders
-
-                    .AppLocation = System.AppDomain.CurrentDomain.BaseDirectory()
-
-                    'when running program in Visual Studio remove "bin\debug" from application location
-                    If Strings.Right(.AppLocation, Len("bin\Debug\")) = "bin\Debug\" Then
-                        .AppLocation = Strings.Left(.AppLocation, Len(.AppLocation) - Len("bin\Debug\"))
-                    ElseIf Strings.Right(.AppLocation, Len("bin\Release\")) = "bin\Release\" Then
-                        .AppLocation = Strings.Left(.AppLocation, Len(.AppLocation) - Len("bin\Release\"))
-                    End If
-
-                    ' Every later path is built by plain concatenation, so AppLocation must end
-                    ' with a backslash.
-                    If Not .AppLocation.EndsWith("\") Then .AppLocation &= "\"
-                    .LanguageLocation = .AppLocation & "Language\"
-
-                End With
+                SetProgramLocation()
 
                 ' The whole raw command-line text is treated as a single settings file path.
                 Dim sCommand As String = Command()
@@ -57,31 +41,7 @@ Namespace My
                 Call EmailWizard_GetConfigValuesFromXml(sXml, SendEmailConfig)
 
 
-                With ProgramFolders
-
-                    ' On the development PC, shared data and documents both point at the program
-                    ' folder.
-                    If bRunningOnDevPC Then
-                        .AppDataCommon = .AppLocation
-                        .MyDocuments = .AppLocation
-                    Else
-                        .AppDataCommon = GetAppCommonDataPath(False)
-                        .MyDocuments = GetAppCommonDataPath(True)
-                    End If
-
-                    ' These subfolders are built from MyDocuments, so they must be set after the
-                    ' branch above.
-                    .TempLocation = .MyDocuments & "Temp\"
-                    .ErrorLogsLocation = .MyDocuments & "ErrorLogs\"
-                    .UserConfigMyDocs = .MyDocuments & "UserConfig\"
-                    .ProgramOptions.GeneralPathAndFilename = .UserConfigMyDocs & "ProgramOptionsGeneral.xml"
-
-                    ' Nothing else creates the folders that the jobs write into.
-                    For Each sFolder As String In {.TempLocation, .ErrorLogsLocation, .UserConfigMyDocs}
-                        IO.Directory.CreateDirectory(sFolder)
-                    Next
-
-                End With
+                SetProgramDataFolders()
 
                 ' Called only after every folder path has been assigned.
                 SetVerConfig()
