@@ -219,9 +219,6 @@ Partial Public Class frmLicenseActivationWizard
                                     cbExistingLicenses.Items.Add(stLicense.ProductName)
                                 Next
                                 cbExistingLicenses.SelectedIndex = 0
-                            End If
-
-                            If bExistingLicenses Then
                                 ' Preselects the existing-license option so tpgNewOrUpgrade opens
                                 ' with a choice already made.
                                 rbExistingLicense.Checked = True

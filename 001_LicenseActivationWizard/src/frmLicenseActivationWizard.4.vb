@@ -148,14 +148,7 @@ Partial Public Class frmLicenseActivationWizard
             Dim Key As String = DEFAULT_REG_PATH
 
             'Feature Set:
-            If bFeatureSetListsLoaded Then
-                ' On later calls the saved feature set is not read again. The current radio choice
-                ' is kept, except that a stick firm code always forces the standard group, as it
-                ' does after the saved feature set on the first call.
-                If IsCmStickFirmCode(WibuFirmCode) Then
-                    rbStandardVersions.Checked = True
-                End If
-            Else
+            If Not bFeatureSetListsLoaded Then
                 ' Feature sets are stored as their id text, for example "107".
                 Dim FeatureSet As String = ReadRegistry(RegistryHive.CurrentUser, Key, "ActivationFeatureSet", "")
                 ' Example: "107" is numeric and greater than 0, so all four combos are searched.
@@ -176,10 +169,15 @@ Partial Public Class frmLicenseActivationWizard
                 Else
                     rbStandardVersions.Checked = True
                 End If
-                If IsCmStickFirmCode(WibuFirmCode) Then rbStandardVersions.Checked = True
                 ' This is set after the first full pass, so the registry's feature set is applied
                 ' only once per form instance.
                 bFeatureSetListsLoaded = True
+            End If
+            ' On later calls the saved feature set is not read again. The current radio choice
+            ' is kept, except that a stick firm code always forces the standard group, also over
+            ' the saved feature set on the first call.
+            If IsCmStickFirmCode(WibuFirmCode) Then
+                rbStandardVersions.Checked = True
             End If
 
             'Serial Number:
