@@ -251,7 +251,7 @@ Namespace CodeMeter
     End Class
 
     ''' <summary>One data item of an entry: text, stored as UTF-16 in Data; DataLen counts its
-    ''' characters (the main program cuts the decoded text to DataLen characters).</summary>
+    ''' bytes.</summary>
     Public Class CmEntryData
         Public Property Data As Byte() = New Byte() {}
         Public Property DataLen As Integer
@@ -560,7 +560,7 @@ Namespace CodeMeter
             If h.ProductCode = 0 Then Return Fail(Of CmEntryData())(ErrorCodes2.InvalidParameter, "invalid parameter: the handle addresses no product entry")
             Dim entry As StoredEntry = Fitting(snap, h).SelectMany(Function(c) c.Entries).FirstOrDefault(Function(e) h.MatchesEntry(e))
             If entry Is Nothing Then Return Fail(Of CmEntryData())(ErrorCodes2.NoEntryFound, "no entry found for firm code " & h.FirmCode & ", product code " & h.ProductCode)
-            Return entry.Data.Select(Function(text) New CmEntryData With {.Data = Encoding.Unicode.GetBytes(text), .DataLen = text.Length}).ToArray()
+            Return entry.Data.Select(Function(text) New CmEntryData With {.Data = Encoding.Unicode.GetBytes(text), .DataLen = text.Length * 2}).ToArray()
         End Function
 
         Private Shared Function Clusters(snap As ContainerSnapshot, h As HCMSysEntry) As CmNetInfoCluster()

@@ -257,8 +257,13 @@ Partial Public Class frmLicenseActivationWizard
     Private Sub SetPrevNextEnabledCloseFinishVisible(Optional bFinishVisible As Boolean = False)
         Try
             If WizardConfig.Mode = eLicenseActivationWizardMode.ContactInfoOnly Then
-                ' Makes a new Bitmap from the icon resource on every call.
-                picContactInfo.Image = New Bitmap(My.Resources.UserContactInfo_64x64.ToBitmap())
+                ' Makes a new Bitmap from the icon resource on every call; the one it replaces
+                ' and the icon's own bitmap are disposed.
+                Dim imgReplaced As Image = picContactInfo.Image
+                Using bmpIcon As Bitmap = My.Resources.UserContactInfo_64x64.ToBitmap()
+                    picContactInfo.Image = New Bitmap(bmpIcon)
+                End Using
+                If imgReplaced IsNot Nothing Then imgReplaced.Dispose()
 
                 btnPrev.Visible = False
                 btnNext.Visible = False

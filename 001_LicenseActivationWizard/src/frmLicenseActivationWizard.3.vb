@@ -178,8 +178,8 @@ Partial Public Class frmLicenseActivationWizard
                     End If
                 End If
                 ' The green success text needs both a valid result and a non-empty list, because
-                ' it reads the mask and serial of thisCmDglCurrentBoxInfo. Whenever bValid is
-                ' False, this branch sets the label to message 1063 on red.
+                ' it reads the mask and serial of thisCmDglCurrentBoxInfo. When bValid is False,
+                ' the label gets message 1063 on red unless it already shows the specific message.
                 If bValid AndAlso CMStickList IsNot Nothing AndAlso CMStickList.Count > 0 Then
                     With lblDglSnFound
                         .Text = GetMsg(1249, "", "", eGetMsgForceCase.None, -1, False) & ": " & thisCmDglCurrentBoxInfo.BoxMask.ToString & "-" & thisCmDglCurrentBoxInfo.SerialNumber.ToString
@@ -192,7 +192,7 @@ Partial Public Class frmLicenseActivationWizard
                         End If
                         .BackColor = SuccessColour
                     End With
-                Else
+                ElseIf bDisplayMsgBox OrElse message = "" Then
                     With lblDglSnFound
                         .Text = GetMsg(1063, "", "", eGetMsgForceCase.None, -1, False)
                         .BackColor = ErrorColour

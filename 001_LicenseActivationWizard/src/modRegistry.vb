@@ -99,13 +99,13 @@ Module modRegistry
     ''' </summary>
     Public Function WriteRegistry(HKEY As RegistryHive, Section As String, Key As String, Value As Object, Optional bSaveOnlyIfKeyDoesNotExist As Boolean = False) As Boolean
 
+        Dim rk As RegistryKey = Registry.CurrentUser
+
         Try
 
             ' RegistryKeyExists treats an empty value as absent, so with
             ' bSaveOnlyIfKeyDoesNotExist set, an existing empty value is still overwritten.
             If bSaveOnlyIfKeyDoesNotExist Then If RegistryKeyExists(HKEY, Section, Key) Then Return True
-
-            Dim rk As RegistryKey = Registry.CurrentUser
 
             Select Case HKEY
                 Case RegistryHive.LocalMachine
@@ -123,13 +123,14 @@ Module modRegistry
             ' String a string value, String() a multi-string and Byte() binary.
             rk.SetValue(Key, Value)
 
-            rk.Close()
-
             Return True
 
         Catch ex As Exception
             ErrorHandler("", MsgBoxStyle.OkOnly, True, True)
             Return False
+        Finally
+            ' The section opened by CreateSubKey is closed also when SetValue throws.
+            If Not rk Is Nothing Then rk.Close()
         End Try
 
     End Function
@@ -205,15 +206,17 @@ Module modRegistry
 
                 ' Repeat this function for any sub-sections
                 For Each Subkey As String In rk.GetSubKeyNames
-                    ' Child paths are built by plain concatenation of the section and the sub-key
-                    ' name, with no separator added.
-                    CopyRegistrySection(HKEY, SectionFrom & Subkey, SectionTo & Subkey)
+                    ' Child paths end with a separator, as the sections passed in do, so the
+                    ' next level's names are joined on correctly.
+                    CopyRegistrySection(HKEY, SectionFrom & Subkey & "\", SectionTo & Subkey & "\")
                 Next
 
             End If
 
         Catch ex As Exception
             ErrorHandler("", MsgBoxStyle.OkOnly, True, True)
+        Finally
+            If Not rk Is Nothing Then rk.Close()
         End Try
 
     End Sub

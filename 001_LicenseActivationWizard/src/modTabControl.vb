@@ -162,6 +162,10 @@ Module modTabControl
                         If .Image IsNot Nothing Then If .ImageSize.Width > 0 Then iTextMaxAvailableWidth -= .ImageSize.Width
                         If iTextMaxAvailableWidth > 0 Then
 
+                            ' A title shortened by an earlier call keeps its full text in the tooltip;
+                            ' it is measured and shortened from that full text again.
+                            If bAddToolTipWhenTextIsTooLong AndAlso .Text.EndsWith("..") AndAlso .ToolTipText.StartsWith(.Text.Substring(0, .Text.Length - 2)) Then .Text = .ToolTipText
+
                             ' Overflow is judged against ActiveTabFont, while the smaller font is
                             ' derived from the page's own Font.
                             If TextRenderer.MeasureText(.Text, tabCtrl.ActiveTabFont).Width > iTextMaxAvailableWidth Then
@@ -189,7 +193,7 @@ Module modTabControl
                                 End While
 
                                 .TabFont = fontNew
-                                ' Later calls measure this shortened text, not the original.
+                                ' Without the tooltip, later calls measure this shortened text, not the original.
                                 .Text = strText
 
                                 If bAddToolTipWhenTextIsTooLong Then

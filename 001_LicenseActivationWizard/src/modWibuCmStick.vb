@@ -118,7 +118,7 @@ Module modWibuCmStick
 				End If
 				CmActLicenseContainerExists = CreateCmActLicenseContainerUsingTemplate(ProgramFolders.LicenseLocation & CmActCalvatroLicenseTemplate_TEST_FirmCode, hcmse, CmActErrorCode)
 				If Not CmActLicenseContainerExists AndAlso CmActErrorCode = CType(273, CodeMeter.ErrorCodes2) Then
-					If MsgBox(GetMsg(1555) & vbNewLine & vbNewLine & GetMsg(1593, "CalvaTro ACT VM") & vbNewLine & vbNewLine & GetMsg(1573) & "?", MsgBoxStyle.Critical Or MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, VerConfig.DisplayName) = MsgBoxResult.Yes Then
+					If MsgBox(GetMsg(1555) & vbNewLine & vbNewLine & GetMsg(1593, "CalvaTro ACT VM") & vbNewLine & vbNewLine & GetMsg(1573) & "?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, VerConfig.DisplayName) = MsgBoxResult.Yes Then
 						CmActLicenseContainerExists = CreateCmActLicenseContainerUsingTemplate(ProgramFolders.LicenseLocation & CmActCalvatroLicenseTemplateVM_TEST_FirmCode, hcmse, CmActErrorCode)
 						If CmActLicenseContainerExists Then
 							' bCmActVM is set only when the VM template succeeded. It is never
@@ -389,6 +389,7 @@ Module modWibuCmStick
 					GetMsg(2810) & " " & cmApi.CmGetLastErrorCode & ": " & cmApi.CmGetLastErrorText & "     ",
 					MsgBoxStyle.Critical, VerConfig.DisplayName)
 				cmApi.CmRelease(hcmse)
+				hcmse = Nothing
 				Return False
 			Else
 				Return True
@@ -742,12 +743,12 @@ Module modWibuCmStick
 				Dim cmEntryData() As CodeMeter.CmEntryData = cmApi.CmGetInfo(hcmse, CType(4, CodeMeter.CmGetInfoOption))
 
 				Dim licenseEntry2ListIndex As Integer = -1
-				' The third entry is used when more than three exist, and the second when there
-				' are exactly two. With one or three entries, or none, the index stays -1. For
-				' example, 5 entries give index 2, 2 give index 1, and 3 give -1, which leads to
-				' the fallback text.
+				' The third entry is used when three or more exist, and the second when there
+				' are exactly two. With one entry, or none, the index stays -1. For example, 5
+				' entries give index 2, 2 give index 1, and 1 gives -1, which leads to the
+				' fallback text.
 				Select Case cmEntryData.Count
-					Case Is > 3
+					Case Is >= 3
 						licenseEntry2ListIndex = 3 - 1
 					Case 2
 						licenseEntry2ListIndex = 2 - 1
@@ -756,11 +757,11 @@ Module modWibuCmStick
 				If licenseEntry2ListIndex >= 0 Then
 					' For example, box 3 with serial 12345 gives "SN 3-12345" followed by four
 					' spaces. The entry data is then appended, decoded as UTF-16 and cut to
-					' DataLen characters.
+					' DataLen bytes, that is DataLen / 2 characters.
 					GetCmDglLicenseDescription = "SN " & CType(currentBoxInfo.BoxMask, UInt32).ToString & "-" & currentBoxInfo.SerialNumber.ToString & "    "
 
 					'Description is from Serial Number Entry 2 (if isCoded) & Entry 1 (if not isCoded)
-					GetCmDglLicenseDescription &= Encoding.Unicode.GetString(cmEntryData(licenseEntry2ListIndex).Data).Substring(0, cmEntryData(licenseEntry2ListIndex).DataLen)
+					GetCmDglLicenseDescription &= Encoding.Unicode.GetString(cmEntryData(licenseEntry2ListIndex).Data).Substring(0, cmEntryData(licenseEntry2ListIndex).DataLen \ 2)
 				End If
 			End If
 		Catch ex As Exception

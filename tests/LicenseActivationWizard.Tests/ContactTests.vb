@@ -1,3 +1,5 @@
+Imports Microsoft.Win32
+
 Public Class ContactTests
 
     <Fact>
@@ -57,6 +59,17 @@ Public Class ContactTests
         Assert.True(IsValidEmailFormat("ann.lee@example.com"))
         Assert.False(IsValidEmailFormat("ann.lee@example"))
         Assert.False(IsValidEmailFormat("ann lee.example.com"))
+    End Sub
+
+    <Fact>
+    Public Sub SavedDetailsCopyWithNestedSectionsAndZeroValues()
+        EnsureStarted()
+        Registry.CurrentUser.DeleteSubKeyTree(DEFAULT_REG_PATH, False)
+        WriteRegistry(RegistryHive.CurrentUser, DEFAULT_REG_PATH & "From\Contact\Phone\", "Count", 0)
+        CopyRegistrySection(RegistryHive.CurrentUser, DEFAULT_REG_PATH & "From\", DEFAULT_REG_PATH & "To\")
+        Using rk As RegistryKey = Registry.CurrentUser.OpenSubKey(DEFAULT_REG_PATH & "To\Contact\Phone")
+            Assert.Equal({"0", RegistryValueKind.DWord.ToString}, {CStr(rk?.GetValue("Count")), rk?.GetValueKind("Count").ToString})
+        End Using
     End Sub
 
 End Class

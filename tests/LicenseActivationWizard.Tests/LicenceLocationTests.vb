@@ -40,7 +40,7 @@ Public Class LicenceLocationTests
             UseContainers(LOCAL_DONGLE, SECOND_LOCAL_DONGLE)
             Assert.Equal({VerConfig.DisplayName & ": " & GetMsg(1556, "2") & vbCrLf & vbCrLf & " •  3-1234567" & vbCrLf & " •  3-1234568" & vbCrLf & vbCrLf & GetMsg(1557)}, ClickNext(frm))
             frm.btnLicenseLocationTestDgl.PerformClick()
-            Assert.Equal({GetMsg(1063), Color.Red.Name}, {frm.lblDglSnFound.Text, frm.lblDglSnFound.BackColor.Name})
+            Assert.Equal({GetMsg(1556, "2") & vbCrLf & vbCrLf & " •  3-1234567" & vbCrLf & " •  3-1234568" & vbCrLf & vbCrLf & GetMsg(1557), Color.Red.Name}, {frm.lblDglSnFound.Text, frm.lblDglSnFound.BackColor.Name})
             Assert.Same(frm.tpgLicenseLocation, frm.tabMain.SelectedTab)
             UseContainers(LOCAL_DONGLE)
             Assert.Empty(ClickNext(frm))

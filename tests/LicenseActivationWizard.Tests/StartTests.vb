@@ -55,4 +55,17 @@ Public Class StartTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TooLongTabTitleIsShortenedOnceAndKeepsItsTooltip()
+        Dim tabs As New Syncfusion.Windows.Forms.Tools.TabControlAdv With {.ItemSize = New Size(80, 20)}
+        Dim tpg As New Syncfusion.Windows.Forms.Tools.TabPageAdv With {.Text = "Licence location and network"}
+        tabs.Controls.Add(tpg)
+        DecreaseTabFontSizeForLongerText(tabs, True)
+        Dim sShortened As String = tpg.Text
+        DecreaseTabFontSizeForLongerText(tabs, True)
+        Assert.Equal({sShortened, "Licence location and network"}, {tpg.Text, tpg.ToolTipText})
+        Assert.EndsWith("..", sShortened)
+        tabs.Dispose()
+    End Sub
+
 End Class
