@@ -584,11 +584,14 @@ Public Class frmDialog
     End Sub
 
     ''' <summary>
-    ''' Confirms with the current values, exactly as pressing OK would.
+    ''' Confirms once with the current values, exactly as pressing OK would. When that leaves the
+    ''' dialog open (a list-only combo without a selection), the user can answer it.
     ''' </summary>
     Private Sub SplashTimer_Tick(sender As Object, e As EventArgs) Handles SplashTimer.Tick
         'test animation
+        SplashTimer.Enabled = False
         OkYesClicked()
+        Me.Enabled = True
     End Sub
 
     ''' <summary>

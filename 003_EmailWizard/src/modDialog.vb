@@ -204,25 +204,27 @@ Module modDialog
 
             Msg = SplitStringToLinesUpToCharsWide(Msg, MaxCharactersWide)
 
-            Dim f As New frmDialog
-            ' Arguments are positional. vbNullString fills the slot where the list helpers pass
-            ' the text shown below their list.
-            f.InitDialog(Title, Msg, DialogButtons, DialogIcon,
-                         bShowDoNotShowThisMessageAgain, DoNotShowThisMessageAgainText,
-                         bResultDoNotShowThisMsgAgain, bReturntDoNotShowThisMsgAgainOnlyWhenDialogResultOk,
-                         bShowInTaskBar, 0, vbNullString, HelpTopicId, MsgExpandable, bMsgExpandableExpanded)
+            Using f As New frmDialog
+                ' Arguments are positional. vbNullString fills the slot where the list helpers pass
+                ' the text shown below their list.
+                f.InitDialog(Title, Msg, DialogButtons, DialogIcon,
+                             bShowDoNotShowThisMessageAgain, DoNotShowThisMessageAgainText,
+                             bResultDoNotShowThisMsgAgain, bReturntDoNotShowThisMsgAgainOnlyWhenDialogResultOk,
+                             bShowInTaskBar, 0, vbNullString, HelpTopicId, MsgExpandable, bMsgExpandableExpanded)
 
-            ' ShowDialog blocks until the form closes and does not dispose it, so f.DialogResult
-            ' can still be read below.
-            f.ShowDialog(Owner)
+                ' ShowDialog blocks until the form closes and does not dispose it, so f.DialogResult
+                ' can still be read below.
+                f.ShowDialog(Owner)
 
-            ' Copied whatever button closed the form. The OK-only choice is passed to the form
-            ' rather than checked here.
-            bResultDoNotShowThisMsgAgain = DialogResults.DoNotShowThisMessageAgain
+                ' Copied whatever button closed the form. The OK-only choice is passed to the form
+                ' rather than checked here.
+                bResultDoNotShowThisMsgAgain = DialogResults.DoNotShowThisMessageAgain
 
-            Return f.DialogResult
+                Return f.DialogResult
+            End Using
         Catch ex As Exception
             ErrorHandler()
+            Return DialogResult.Cancel
         End Try
     End Function
 
@@ -289,28 +291,29 @@ Module modDialog
                 End With
             Next
 
-            Dim f As New frmDialog
-            f.InitDialog(Title, Msg, DialogButtons, DialogIcon,
-                         bShowDoNotShowThisMessageAgain, DoNotShowThisMessageAgainText,
-                         bResultDoNotShowThisMsgAgain, bReturntDoNotShowThisMsgAgainOnlyWhenDialogResultOk, False, 0, MsgBelow)
+            Using f As New frmDialog
+                f.InitDialog(Title, Msg, DialogButtons, DialogIcon,
+                             bShowDoNotShowThisMessageAgain, DoNotShowThisMessageAgainText,
+                             bResultDoNotShowThisMsgAgain, bReturntDoNotShowThisMsgAgainOnlyWhenDialogResultOk, False, 0, MsgBelow)
 
-            ' Shown without an owner, unlike DialogMsgBox.
-            f.ShowDialog()
+                ' Shown without an owner, unlike DialogMsgBox.
+                f.ShowDialog()
 
-            If f.DialogResult = DialogResult.OK Then
-                For i = 0 To ListTable.Rows.Count - 1
-                    ' The text is converted to Boolean, so "1" counts as selected and the first
-                    ' selected row wins. For example, answers "0", "1", "0" give ResultOption = 1.
-                    If DialogResults.Value(i) Then
-                        ResultOption = i
-                        Exit For
-                    End If
-                Next
-            End If
+                If f.DialogResult = DialogResult.OK Then
+                    For i = 0 To ListTable.Rows.Count - 1
+                        ' The text is converted to Boolean, so "1" counts as selected and the first
+                        ' selected row wins. For example, answers "0", "1", "0" give ResultOption = 1.
+                        If DialogResults.Value(i) Then
+                            ResultOption = i
+                            Exit For
+                        End If
+                    Next
+                End If
 
-            bResultDoNotShowThisMsgAgain = DialogResults.DoNotShowThisMessageAgain
+                bResultDoNotShowThisMsgAgain = DialogResults.DoNotShowThisMessageAgain
 
-            Return f.DialogResult
+                Return f.DialogResult
+            End Using
         Catch ex As Exception
             ErrorHandler()
             Return DialogResult.Cancel
@@ -377,25 +380,26 @@ Module modDialog
                 End With
             Next
 
-            Dim f As New frmDialog
-            f.InitDialog(Title, Msg, DialogButtons, DialogIcon,
-                         bShowDoNotShowThisMessageAgain, DoNotShowThisMessageAgainText,
-                         bResultDoNotShowThisMsgAgain, bReturntDoNotShowThisMsgAgainOnlyWhenDialogResultOk, False, 0, MsgBelowCheckboxes)
+            Using f As New frmDialog
+                f.InitDialog(Title, Msg, DialogButtons, DialogIcon,
+                             bShowDoNotShowThisMessageAgain, DoNotShowThisMessageAgainText,
+                             bResultDoNotShowThisMsgAgain, bReturntDoNotShowThisMsgAgainOnlyWhenDialogResultOk, False, 0, MsgBelowCheckboxes)
 
-            ' Shown modally over Owner.
-            f.ShowDialog(Owner)
+                ' Shown modally over Owner.
+                f.ShowDialog(Owner)
 
-            If f.DialogResult = DialogResult.OK Then
-                For i = 0 To ListTable.Rows.Count - 1
-                    ' Each answer string is converted back to eDialogCheckBoxChecked through its
-                    ' number, so "1" becomes Checked and "0" becomes Unchecked.
-                    ResultChecked(i) = DialogResults.Value(i)
-                Next
-            End If
+                If f.DialogResult = DialogResult.OK Then
+                    For i = 0 To ListTable.Rows.Count - 1
+                        ' Each answer string is converted back to eDialogCheckBoxChecked through its
+                        ' number, so "1" becomes Checked and "0" becomes Unchecked.
+                        ResultChecked(i) = DialogResults.Value(i)
+                    Next
+                End If
 
-            bResultDoNotShowThisMsgAgain = DialogResults.DoNotShowThisMessageAgain
+                bResultDoNotShowThisMsgAgain = DialogResults.DoNotShowThisMessageAgain
 
-            Return f.DialogResult
+                Return f.DialogResult
+            End Using
         Catch ex As Exception
             ErrorHandler()
             ' Any failure before ShowDialog, such as a ResultChecked array shorter than List, ends
@@ -463,20 +467,21 @@ Module modDialog
                 .Value = ResultValue
             End With
 
-            Dim f As New frmDialog
-            f.InitDialog(Title, Msg, DialogButtons, DialogIcon,
-                         bShowDoNotShowThisMessageAgain, DoNotShowThisMessageAgainText,
-                         bResultDoNotShowThisMsgAgain, bReturntDoNotShowThisMsgAgainOnlyWhenDialogResultOk, False, 0, MsgBelowList)
+            Using f As New frmDialog
+                f.InitDialog(Title, Msg, DialogButtons, DialogIcon,
+                             bShowDoNotShowThisMessageAgain, DoNotShowThisMessageAgainText,
+                             bResultDoNotShowThisMsgAgain, bReturntDoNotShowThisMsgAgainOnlyWhenDialogResultOk, False, 0, MsgBelowList)
 
-            f.ShowDialog()
+                f.ShowDialog()
 
-            If f.DialogResult = DialogResult.OK Then
-                ResultValue = DialogResults.Value(0)
-            End If
+                If f.DialogResult = DialogResult.OK Then
+                    ResultValue = DialogResults.Value(0)
+                End If
 
-            bResultDoNotShowThisMsgAgain = DialogResults.DoNotShowThisMessageAgain
+                bResultDoNotShowThisMsgAgain = DialogResults.DoNotShowThisMessageAgain
 
-            Return f.DialogResult
+                Return f.DialogResult
+            End Using
         Catch ex As Exception
             ErrorHandler()
             Return DialogResult.Cancel
@@ -575,31 +580,32 @@ Module modDialog
                 End With
             Next
 
-            Dim f As New frmDialog
-            f.InitDialog(Title, Msg, DialogButtons, DialogIcon,
-                         bShowDoNotShowThisMessageAgain, DoNotShowThisMessageAgainText,
-                         bResultDoNotShowThisMsgAgain, bReturntDoNotShowThisMsgAgainOnlyWhenDialogResultOk, False, 0, MsgBelowList,
-                         _HelpTopicId)
+            Using f As New frmDialog
+                f.InitDialog(Title, Msg, DialogButtons, DialogIcon,
+                             bShowDoNotShowThisMessageAgain, DoNotShowThisMessageAgainText,
+                             bResultDoNotShowThisMsgAgain, bReturntDoNotShowThisMsgAgainOnlyWhenDialogResultOk, False, 0, MsgBelowList,
+                             _HelpTopicId)
 
-            f.ShowDialog()
+                f.ShowDialog()
 
-            If f.DialogResult = DialogResult.OK Then
-                ' Row 0 holds the combo answer. Option answers are then searched from row 2, and
-                ' the found row index is shifted back by iOptStart, so row 3 selected gives
-                ' ResultValueOption = 1. If none is selected, ResultValueOption keeps its starting
-                ' value.
-                ResultValueList = DialogResults.Value(0)
-                For i = iOptStart To iOptEnd
-                    If DialogResults.Value(i) Then
-                        ResultValueOption = i - iOptStart
-                        Exit For
-                    End If
-                Next
-            End If
+                If f.DialogResult = DialogResult.OK Then
+                    ' Row 0 holds the combo answer. Option answers are then searched from row 2, and
+                    ' the found row index is shifted back by iOptStart, so row 3 selected gives
+                    ' ResultValueOption = 1. If none is selected, ResultValueOption keeps its starting
+                    ' value.
+                    ResultValueList = DialogResults.Value(0)
+                    For i = iOptStart To iOptEnd
+                        If DialogResults.Value(i) Then
+                            ResultValueOption = i - iOptStart
+                            Exit For
+                        End If
+                    Next
+                End If
 
-            bResultDoNotShowThisMsgAgain = DialogResults.DoNotShowThisMessageAgain
+                bResultDoNotShowThisMsgAgain = DialogResults.DoNotShowThisMessageAgain
 
-            Return f.DialogResult
+                Return f.DialogResult
+            End Using
         Catch ex As Exception
             ErrorHandler()
             Return DialogResult.Cancel

@@ -83,4 +83,14 @@ Public Class ClipboardWizardTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TimedConfirmationClosesOnceAndStopsItsTimer()
+        EnsureStarted()
+        Using f As New frmDialog
+            f.InitDialog("Support request", "Copied", eDialogButtons.OK, eDialogIcon.Information, False, "", False, True, False, 100)
+            Assert.Equal(DialogResult.OK, f.ShowDialog())
+            Assert.False(f.SplashTimer.Enabled)
+        End Using
+    End Sub
+
 End Class
