@@ -321,14 +321,14 @@ Public Class frmMain
                                                         ' the same name and address is merged into the
                                                         ' existing row. The new ID is appended to its
                                                         ' comma-separated ID text unless that text already
-                                                        ' contains it, and the last access takes the value
+                                                        ' lists it, and the last access takes the value
                                                         ' of the entry processed last. Example: IDs 4 then 9
                                                         ' give "4,9". Only newly added rows count toward
                                                         ' nUsers.
                                                         For nRow As Integer = 0 To tbl.Rows.Count - 1
                                                             If tbl.Rows(nRow)(COL_DGL_SN) = row(COL_DGL_SN) AndAlso tbl.Rows(nRow)(COL_USER_NAME) = row(COL_USER_NAME) AndAlso tbl.Rows(nRow)(COL_ADDRESS) = row(COL_ADDRESS) Then
                                                                 bSameUserAndComputer = True
-                                                                If Not tbl.Rows(nRow)(COL_ID).ToString.Contains(CStr(row(COL_ID))) Then tbl.Rows(nRow)(COL_ID) += "," + row(COL_ID)
+                                                                If Not tbl.Rows(nRow)(COL_ID).ToString.Split(","c).Contains(CStr(row(COL_ID))) Then tbl.Rows(nRow)(COL_ID) += "," + row(COL_ID)
                                                                 tbl.Rows(nRow)(COL_LAST_ACCESS) = row(COL_LAST_ACCESS)
                                                             End If
                                                         Next
@@ -380,11 +380,19 @@ Public Class frmMain
                         Next
                     End If
                 End If
+                ' The last handle of this search (per box, or the firm-level one) is released
+                ' before the next search opens its own.
+                If hcmse IsNot Nothing Then
+                    cmApi.CmRelease(hcmse)
+                    hcmse = Nothing
+                End If
             Next
 
         Catch ex As Exception
             ErrorHandler()
         Finally
+            If hcmse IsNot Nothing Then cmApi.CmRelease(hcmse)
+            hcmse = Nothing
             Cursor = Cursors.Default
         End Try
     End Sub
@@ -494,13 +502,13 @@ Public Class frmMain
                     Next
                 End With
 
-                ' The minimum width sums every scaled column width, then adds the row header when
-                ' it is shown, and a scrollbar plus a small margin.
+                ' The minimum width sums every column width (already scaled by the caller), then
+                ' adds the row header when it is shown, and a scrollbar plus a small margin.
                 Dim szGridMinimumSize As New Size(0, 0)
                 With .TableDescriptor
                     For Each item In dictColWidths
-                        .Columns(item.Key).Width = CInt(item.Value * WindowsDpiScaleFactor)
-                        szGridMinimumSize.Width += CInt(item.Value * WindowsDpiScaleFactor)
+                        .Columns(item.Key).Width = item.Value
+                        szGridMinimumSize.Width += item.Value
                     Next
                 End With
 
@@ -654,8 +662,8 @@ Public Class frmMain
                 If e.Style.Text.EndsWith("Items") Then e.Style.Text = e.Style.Text.Substring(0, e.Style.Text.LastIndexOf(" - "))
 
                 ' The caption of the container in use is drawn white on steel blue; it is found by
-                ' looking for its serial text inside the caption.
-                If WibuUsedBoxInfo.SerialNumber <> 0 AndAlso e.Style.Text.Contains(GetDglSnString(WibuUsedBoxInfo.BoxMask, WibuUsedBoxInfo.SerialNumber)) Then
+                ' looking for its whole serial text, " SN: 3-1234567]", inside the caption.
+                If WibuUsedBoxInfo.SerialNumber <> 0 AndAlso e.Style.Text.Contains(" SN: " + GetDglSnString(WibuUsedBoxInfo.BoxMask, WibuUsedBoxInfo.SerialNumber) + "]") Then
                     e.Style.BackColor = Color.SteelBlue
                     e.Style.TextColor = Color.White
                 End If

@@ -317,6 +317,7 @@ Module modGlobalRoutines_Shared
                         nMaxtextWidthInCombobox = nTextWidthInPixels
                     End If
                 Next
+                g.Dispose()
 
                 ' Width = longest text + scroll bar width (already DPI-scaled) + 3 scaled pixels.
                 ' With text 120 px, scroll bar 17 and scale 1 that is 140; MaxWidth 130 cuts it to
@@ -662,10 +663,16 @@ Module modGlobalRoutines_Shared
                 Dim nHours As Integer = TimeSpan.FromSeconds(Seconds).Hours
                 Dim nMins As Integer = TimeSpan.FromSeconds(Seconds).Minutes
                 Dim nSecs As Integer = TimeSpan.FromSeconds(Seconds).Seconds
-                ' Here 125 s gives "2min 5sec" and 45 s gives "45sec"; fractional seconds are
-                ' dropped by TimeSpan.Seconds.
+                ' Here 90125 s gives "1d 1h 2min 5sec", 125 s gives "2min 5sec" and 45 s gives
+                ' "45sec"; fractional seconds are dropped by TimeSpan.Seconds.
+                If nDays > 0 Then
+                    strResult = nDays & "d "
+                End If
+                If nHours > 0 Then
+                    strResult = strResult & nHours & "h "
+                End If
                 If nMins > 0 Then
-                    strResult = nMins & "min "
+                    strResult = strResult & nMins & "min "
                 End If
                 strResult = strResult & nSecs & "sec"
             End If

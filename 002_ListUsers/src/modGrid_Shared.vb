@@ -230,10 +230,10 @@ Module modGrid_Shared
                                 Else
                                     bcol = 0
                                 End If
-                                ' For row ranges the end column is ColCount minus the header
-                                ' offset. With a row header and ColCount 10, columns 1 to 9 are
+                                ' For row ranges the end column is ColCount, as for the whole
+                                ' table. With a row header and ColCount 10, columns 1 to 10 are
                                 ' copied.
-                                ecol = .TableModel.ColCount - bcol
+                                ecol = .TableModel.ColCount
                             Case Grid.GridRangeInfoType.Cols
                                 brow = 0
                                 erow = .TableModel.RowCount
@@ -590,12 +590,15 @@ Module modGrid_Shared
             'set Excel Cell format for floats where needed
             SetExcelColumnsFormatFromGridGrouping(worksheet, ggc)
 
-            workbook.SaveAs(strWorkbookPathAndFilename)
-            workbook.Close()
-            ' The not-saved check is turned off before Dispose, after the workbook has already
-            ' been saved and closed.
-            engine.ThrowNotSavedOnDestroy = False
-            engine.Dispose()
+            ' The workbook is closed and the engine released even when saving fails. The
+            ' not-saved check is turned off before Dispose, after the workbook has been closed.
+            Try
+                workbook.SaveAs(strWorkbookPathAndFilename)
+            Finally
+                workbook.Close()
+                engine.ThrowNotSavedOnDestroy = False
+                engine.Dispose()
+            End Try
 
             Return True
         Catch ex As Exception
@@ -737,10 +740,13 @@ Module modGrid_Shared
                 Next
             Next
 
-            workbook.SaveAs(strWorkbookPathAndFilename)
-            workbook.Close()
-            engine.ThrowNotSavedOnDestroy = False
-            engine.Dispose()
+            Try
+                workbook.SaveAs(strWorkbookPathAndFilename)
+                workbook.Close()
+            Finally
+                engine.ThrowNotSavedOnDestroy = False
+                engine.Dispose()
+            End Try
 
             Return True
         Catch ex As Exception

@@ -374,8 +374,10 @@ Module modLanguage
 
                                                     ' Sub-entries are only reached when the parent
                                                     ' entry's tag is not Nothing, because this block
-                                                    ' sits inside that test.
-                                                    If ToolStripMenuItemWork.DropDownItems.Count > 0 Then
+                                                    ' sits inside that test, and when the entry is a
+                                                    ' drop-down item (not a text box, combo box or
+                                                    ' separator).
+                                                    If ToolStripMenuItemWork.DropDownItems.Count > 0 AndAlso TypeOf ToolStripMenuItemWork.DropDownItems(j) Is ToolStripDropDownItem Then
                                                         With CType(ToolStripMenuItemWork.DropDownItems(j), ToolStripDropDownItem)
                                                             For k = 0 To .DropDownItems.Count - 1
                                                                 MsgId = 0

@@ -65,10 +65,11 @@ Module modWindowsDpi_Shared
 
         Try
             ' Get the actual DpiY screen value and the associated scalefactor
-            Dim go As New PictureBox
-            ' A throwaway PictureBox supplies a Graphics object to read DpiY from; at 144 DPI the
-            ' factor becomes 144 / 96 = 1.5.
-            WindowsDpiSetting = go.CreateGraphics.DpiY
+            Using go As New PictureBox, gr As Graphics = go.CreateGraphics
+                ' A throwaway PictureBox supplies a Graphics object to read DpiY from; at 144 DPI
+                ' the factor becomes 144 / 96 = 1.5.
+                WindowsDpiSetting = gr.DpiY
+            End Using
             WindowsDpiScaleFactor = WindowsDpiSetting / 96
 
         Catch ex As Exception
@@ -121,6 +122,7 @@ Module modWindowsDpi_Shared
             ScaledImage = New Bitmap(CInt(imgSource.Width * WindowsDpiScaleFactor1), CInt(imgSource.Height * WindowsDpiScaleFactor1))
             grScaledImage = Graphics.FromImage(ScaledImage)
             grScaledImage.DrawImage(imgSource, 0, 0, ScaledImage.Width + 1, ScaledImage.Height + 1)
+            grScaledImage.Dispose()
             Return ScaledImage
 
         Catch ex As Exception

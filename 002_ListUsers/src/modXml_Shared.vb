@@ -216,11 +216,12 @@ Module modXml_Shared
             If VarType(Value) = VariantType.String Then
                 strValue = CStr(Value)
                 If bFormatTextForXml Then
-                    ' A placeholder protects existing "&amp;" from being escaped twice: "A &amp; B
-                    ' & C" becomes "A ||| B &amp; C", then "A &amp; B &amp; C".
-                    strValue = Replace(strValue, "&amp;", "|||")
+                    ' A placeholder (a NUL character, which no stored text holds) protects existing
+                    ' "&amp;" from being escaped twice: "A &amp; B & C" becomes "A <NUL> B &amp; C",
+                    ' then "A &amp; B &amp; C".
+                    strValue = Replace(strValue, "&amp;", vbNullChar)
                     strValue = Replace(strValue, "&", "&amp;")
-                    strValue = Replace(strValue, "|||", "&amp;")
+                    strValue = Replace(strValue, vbNullChar, "&amp;")
                 End If
             ElseIf TypeOf (Value) Is Color Then
                 Dim c As Color : c = CType(Value, Color)
