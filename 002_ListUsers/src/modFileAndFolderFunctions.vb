@@ -62,11 +62,10 @@ Module modFileAndFolderFunctions
                 ' Only the top level of the folder is listed; subfolders are not searched.
                 Dim FilesIn = IO.Directory.GetFiles(strPath).ToList
                 For Each f In FilesIn
-                    ' GetFiles returns full paths, so the text is compared against the folder part
-                    ' as well as the file name, and an empty search text matches every file.
-                    ' Example: searching for "log", "C:\Logs\a.txt" counts because the lower-cased
-                    ' path contains "logs".
-                    If f.ToLower.Contains(strFileContains.ToLower) Then
+                    ' GetFiles returns full paths, so only the file name is compared, and an
+                    ' empty search text matches every file. Example: searching for "log",
+                    ' "C:\Logs\a.txt" does not count, while "C:\Logs\log1.txt" does.
+                    If IO.Path.GetFileName(f).ToLower.Contains(strFileContains.ToLower) Then
                         NumFilesFound_ += 1
                     End If
                 Next
@@ -357,7 +356,7 @@ Module modFileAndFolderFunctions
         '----- Return the name of a file without the file extension
         Try
             Dim filename As String = My.Computer.FileSystem.GetName(PathAndFilename)
-            Dim Extension As String = GetFileExtention(PathAndFilename)
+            Dim Extension As String = GetFileExtention(filename)
             If Extension = "" Then Return filename
             Return filename.Substring(0, filename.Length - Extension.Length - 1)
         Catch ex As Exception
@@ -373,7 +372,7 @@ Module modFileAndFolderFunctions
     Public Function GetPathAndFilenameWithoutExtensionGivenPathAndFilename(PathAndFilename As String) As String
         '----- Return the path and file name of a file without the file extension
         Try
-            Dim Extension As String = GetFileExtention(PathAndFilename)
+            Dim Extension As String = GetFileExtention(My.Computer.FileSystem.GetName(PathAndFilename))
             If Extension = "" Then Return PathAndFilename
             Return PathAndFilename.Substring(0, PathAndFilename.Length - Extension.Length - 1)
         Catch ex As Exception
@@ -742,7 +741,7 @@ Module modFileAndFolderFunctions
         Try
             Dim idx As Integer = PathAndFilename.LastIndexOf("\")
             Dim Filename As String = PathAndFilename.Substring(idx + 1)
-            Dim FolderPath As String = PathAndFilename.Substring(0, idx)
+            Dim FolderPath As String = PathAndFilename.Substring(0, Math.Max(idx, 0))
             ' Both checks share this list; each adds a character only once, so a character found
             ' in both parts appears once in the message.
             Dim lstUsedInvalidChars As New List(Of String)

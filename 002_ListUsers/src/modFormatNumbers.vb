@@ -158,13 +158,13 @@ Module modFormatNumbers
             'This forces a . only as the decimal point
             'This is primarily used for XML so as not to lose data precision when cross-local users
             'read/write to files.
-            If bForceDecimalAsDot Then
+            If bForceDecimalAsDot AndAlso Not bReturnFormatString Then
                 If strCurDecimal = DECIMAL_COMMA Then    'Replace decimals AKA comma's
-                    ' This replacement sequence is applied only when the stored locale decimal is
-                    ' the comma.
-                    FormatNumbers = strFormat.Replace(DECIMAL_POINT, ";")
-                    FormatNumbers = strFormat.Replace(DECIMAL_COMMA, DECIMAL_POINT)
-                    FormatNumbers = strFormat.Replace(";", DECIMAL_COMMA)
+                    ' When the stored locale decimal is the comma, the formatted number has its
+                    ' commas and dots swapped, with ";" holding the dots meanwhile.
+                    FormatNumbers = Format$(dNumber, strFormat).Replace(DECIMAL_POINT, ";")
+                    FormatNumbers = FormatNumbers.Replace(DECIMAL_COMMA, DECIMAL_POINT)
+                    Return FormatNumbers.Replace(";", DECIMAL_COMMA)
                 End If
             End If
 
@@ -268,10 +268,11 @@ Module modFormatNumbers
     End Function
 
     ''' <summary>
-    ''' Keys are compared both as Keys enum codes and as Asc character codes, because KeyDown and
-    ''' KeyPress callers pass different values. Navigation, editing, Enter and Escape keys, and
-    ''' digit keys are accepted without checks. Only "e", "+", "-" and decimal-symbol keys go on to
-    ''' the strict checks. Every other key is rejected.
+    ''' KeyAscii is the character code that a KeyPress caller passes, so only the Keys codes that
+    ''' equal their key's character are compared: the codes of keys that type no character
+    ''' (arrows, Home, End, Delete, number pad) equal those of punctuation and letters. Backspace,
+    ''' Enter and Escape, and digits are accepted without checks. Only "e", "+", "-" and
+    ''' decimal-symbol keys go on to the strict checks. Every other key is rejected.
     ''' </summary>
     Public Function IsTextInputNumeric(ByVal KeyAscii As Integer, ByVal Text As String, Optional ByVal bStrict As Boolean = True) As Boolean
         'Used in KeyPress events to limit a text box to numbers only.
@@ -294,30 +295,24 @@ Module modFormatNumbers
             'KeyCode Ascii values to allow in a numeric filter condition
             'Skip allowing US OEM style keypad entry (their comma (.) which is the decimal point
             '='s and +'s can only be entered as SHIFT + keycode.
-            If Not (KeyAscii = Keys.Up Or KeyAscii = Keys.Down Or KeyAscii = Keys.Left Or KeyAscii = Keys.Right) Then    'Allow arrows
-                If Not (KeyAscii = Keys.Home Or KeyAscii = Keys.End) Then    'Home and End keys
-                    If Not (KeyAscii = Keys.Enter Or KeyAscii = Keys.Escape) Then    'Enter and Escape keys
-                        If Not (KeyAscii = Keys.Back Or KeyAscii = Keys.Delete) Then    'Backspace and delete are allowed
-                            If Not (KeyAscii >= Keys.NumPad0 And KeyAscii <= Keys.NumPad9) Then    'Number pad
-                                If Not (KeyAscii >= Keys.D0 And KeyAscii <= Keys.D9) Then    '0 to 9
-                                    'Special number key check
-                                    If KeyAscii = Asc("e") Or KeyAscii = Keys.E Then    'allow an e ONLY if it is not SHIFT-
-                                        ' In strict mode, a second exponent letter is refused when
-                                        ' either case is already present in the text.
-                                        If bStrict And (InStr(Text, "e") Or InStr(Text, "E")) Then bIsValid = False
-                                    ElseIf KeyAscii = Keys.Subtract Or KeyAscii = Asc("-") Then    'E only, or start of the string
-                                        If bStrict And InStr(Text, "-") Then bIsValid = False
-                                    ElseIf KeyAscii = Keys.Add Or KeyAscii = Asc("+") Then    'E only
-                                        If bStrict And InStr(Text, "+") Then bIsValid = False
-                                    ElseIf KeyAscii = Asc(strLocaleDecimal) Or KeyAscii = Keys.Decimal Or KeyAscii = Asc(".") Or KeyAscii = Keys.OemPeriod Or KeyAscii = Keys.OemComma Then
-                                        ' The strict check looks only for the locale decimal in
-                                        ' the existing text, whichever decimal key was pressed.
-                                        If bStrict And InStr(Text, strLocaleDecimal) Then bIsValid = False
-                                    Else
-                                        bIsValid = False
-                                    End If
-                                End If
-                            End If
+            If Not (KeyAscii = Keys.Enter Or KeyAscii = Keys.Escape) Then    'Enter and Escape keys
+                If Not (KeyAscii = Keys.Back) Then    'Backspace is allowed
+                    If Not (KeyAscii >= Keys.D0 And KeyAscii <= Keys.D9) Then    '0 to 9
+                        'Special number key check
+                        If KeyAscii = Asc("e") Or KeyAscii = Keys.E Then    'allow an e ONLY if it is not SHIFT-
+                            ' In strict mode, a second exponent letter is refused when
+                            ' either case is already present in the text.
+                            If bStrict And (InStr(Text, "e") Or InStr(Text, "E")) Then bIsValid = False
+                        ElseIf KeyAscii = Asc("-") Then    'E only, or start of the string
+                            If bStrict And InStr(Text, "-") Then bIsValid = False
+                        ElseIf KeyAscii = Asc("+") Then    'E only
+                            If bStrict And InStr(Text, "+") Then bIsValid = False
+                        ElseIf KeyAscii = Asc(strLocaleDecimal) Or KeyAscii = Asc(".") Then
+                            ' The strict check looks only for the locale decimal in
+                            ' the existing text, whichever decimal key was pressed.
+                            If bStrict And InStr(Text, strLocaleDecimal) Then bIsValid = False
+                        Else
+                            bIsValid = False
                         End If
                     End If
                 End If

@@ -251,8 +251,8 @@ Module modRegistry
 
                 ' Despite the function's name, this tests a named value under the subkey, not the
                 ' subkey itself. An empty Key tests the key's default value, and a value holding
-                ' "" counts as absent.
-                Return objectReg.GetValue(Key) <> Nothing
+                ' "" counts as absent; as in ReadRegistry, a DWORD of 0 reads "0" and counts.
+                Return CStr(objectReg.GetValue(Key)) <> Nothing
 
             End If
 
@@ -312,12 +312,14 @@ Module modRegistry
             '*** Recurse through and copy all the sub-keys
             For Each sKeyName As String In objectReg.GetSubKeyNames
                 ' Child paths are formed by plain concatenation, so the section arguments are
-                ' expected to end with a backslash: "Src\" plus the child "Opt" gives "Src\Opt".
-                CopyRegistrySection(HKEY, SectionFrom & sKeyName, SectionTo & sKeyName)
+                ' expected to end with a backslash: "Src\" plus the child "Opt" gives "Src\Opt\".
+                CopyRegistrySection(HKEY, SectionFrom & sKeyName & "\", SectionTo & sKeyName & "\")
             Next
 
         Catch ex As Exception
             ErrorHandler("", MsgBoxStyle.OkOnly, True, True)
+        Finally
+            If objectReg IsNot Nothing Then objectReg.Close()
         End Try
 
     End Sub
