@@ -159,9 +159,9 @@ Module modRegistry
 
             If rk Is Nothing Then Return False
 
-            ' A value equal to its type's default, such as an empty string or a DWORD of 0,
-            ' compares equal to Nothing under VB rules and so counts as absent.
-            Return rk.GetValue(Key) <> Nothing
+            ' An empty string compares equal to Nothing under VB rules and so counts as absent;
+            ' a DWORD of 0 reads "0" and counts as present.
+            Return CStr(rk.GetValue(Key)) <> Nothing
 
         Catch ex As Exception
             ErrorHandler("", MsgBoxStyle.OkOnly, True, True)

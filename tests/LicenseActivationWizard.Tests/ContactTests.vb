@@ -66,6 +66,7 @@ Public Class ContactTests
         EnsureStarted()
         Registry.CurrentUser.DeleteSubKeyTree(DEFAULT_REG_PATH, False)
         WriteRegistry(RegistryHive.CurrentUser, DEFAULT_REG_PATH & "From\Contact\Phone\", "Count", 0)
+        WriteRegistry(RegistryHive.CurrentUser, DEFAULT_REG_PATH & "From\Contact\Phone\", "Count", 7, True)
         CopyRegistrySection(RegistryHive.CurrentUser, DEFAULT_REG_PATH & "From\", DEFAULT_REG_PATH & "To\")
         Using rk As RegistryKey = Registry.CurrentUser.OpenSubKey(DEFAULT_REG_PATH & "To\Contact\Phone")
             Assert.Equal({"0", RegistryValueKind.DWord.ToString}, {CStr(rk?.GetValue("Count")), rk?.GetValueKind("Count").ToString})

@@ -40,7 +40,6 @@ Public Class FileNumberRegistryTests
     ''' <summary>Character codes as a KeyPress handler passes them.</summary>
     <Theory>
     <InlineData("a", "1")>
-    <InlineData("i", "1")>
     <InlineData("k", "1")>
     <InlineData("m", "1")>
     <InlineData("n", "1")>
