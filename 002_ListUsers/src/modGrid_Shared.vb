@@ -503,6 +503,20 @@ Module modGrid_Shared
 #Region "Excel Grid Functions"
 
     ''' <summary>
+    ''' Saves the workbook, then closes it and releases the engine, also when saving fails. The
+    ''' not-saved check is turned off before Dispose, after the workbook has been closed.
+    ''' </summary>
+    Private Sub ExportGridToExcel_SaveAndRelease(engine As Syncfusion.XlsIO.ExcelEngine, workbook As Syncfusion.XlsIO.IWorkbook, strWorkbookPathAndFilename As String)
+        Try
+            workbook.SaveAs(strWorkbookPathAndFilename)
+        Finally
+            workbook.Close()
+            engine.ThrowNotSavedOnDestroy = False
+            engine.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Asks the user for a save path, suggesting InitFilename with an .xlsx extension and offering
     ''' both .xlsx and .xls. It returns the chosen path, or an empty string on cancel or error, and
     ''' callers treat the empty string as "abort quietly".
@@ -590,15 +604,7 @@ Module modGrid_Shared
             'set Excel Cell format for floats where needed
             SetExcelColumnsFormatFromGridGrouping(worksheet, ggc)
 
-            ' The workbook is closed and the engine released even when saving fails. The
-            ' not-saved check is turned off before Dispose, after the workbook has been closed.
-            Try
-                workbook.SaveAs(strWorkbookPathAndFilename)
-            Finally
-                workbook.Close()
-                engine.ThrowNotSavedOnDestroy = False
-                engine.Dispose()
-            End Try
+            ExportGridToExcel_SaveAndRelease(engine, workbook, strWorkbookPathAndFilename)
 
             Return True
         Catch ex As Exception
@@ -740,13 +746,7 @@ Module modGrid_Shared
                 Next
             Next
 
-            Try
-                workbook.SaveAs(strWorkbookPathAndFilename)
-                workbook.Close()
-            Finally
-                engine.ThrowNotSavedOnDestroy = False
-                engine.Dispose()
-            End Try
+            ExportGridToExcel_SaveAndRelease(engine, workbook, strWorkbookPathAndFilename)
 
             Return True
         Catch ex As Exception
