@@ -192,6 +192,8 @@ Module modTabControl
                                     iLenText -= 1
                                 End While
 
+                                ' The smaller font of an earlier call is released before it is replaced.
+                                If .TabFont IsNot Nothing Then .TabFont.Dispose()
                                 .TabFont = fontNew
                                 ' Without the tooltip, later calls measure this shortened text, not the original.
                                 .Text = strText
