@@ -192,7 +192,7 @@ Public Class frmEmailMapiOcx
                                                 ErrorCode, ErrorDescription) = False Then
                     If SendEmailConfig.FormConfig = modEmailWizard_Shared.eSendEmailFormConfig.NoWizard Then
                         'Add exit code for 3rd party programs
-                        System.Environment.ExitCode = 123
+                        System.Environment.ExitCode = EMAIL_WIZARD_EXIT_CODE_FAILED_TO_LAUNCH_EMAIL_CLIENT
                     Else
                         ' The message joins two localized texts with a blank line, then adds the
                         ' code and description; code 5 with description "Denied" ends with "5:
