@@ -340,7 +340,7 @@ Public Class frmDialog
     ''' KeyPreview is True in the designer, so F1 reaches this handler even when a child control has
     ''' focus.
     ''' </summary>
-    Private Sub frmMove_KeyDown(sender As Object,
+    Private Sub frmDialog_KeyDown(sender As Object,
                                 e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F1 Then
             ShowHelpTopic(HelpTopicId, False)
