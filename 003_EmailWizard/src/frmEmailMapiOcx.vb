@@ -146,8 +146,7 @@ Public Class frmEmailMapiOcx
     Private Sub ContinueWithAdditionalErrorHandling()
         Try
             If SendEmailConfig.ErrorMsg <> "" Then
-                Dim Msg As String = SendEmailConfig.ErrorMsg
-                DialogMsgBox(Msg,
+                DialogMsgBox(SendEmailConfig.ErrorMsg,
                              eDialogButtons.OK,
                              eDialogIcon.Information,
                              VerConfig.DisplayName, False, "", False, True, 80, False, Nothing,
