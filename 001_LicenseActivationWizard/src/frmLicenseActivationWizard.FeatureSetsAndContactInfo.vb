@@ -318,7 +318,7 @@ Partial Public Class frmLicenseActivationWizard
 
                 Else
                     'Failed try again or quit
-                    If iNumActivationTries = 3 Then
+                    If iNumActivationTries = MAX_ACTIVATION_TRIES Then
                         Close()  'Give up - just quit form
                     Else
                         iNumActivationTries += 1

@@ -115,7 +115,7 @@ Partial Public Class frmLicenseActivationWizard
                         ' Checks run in order: first that a real feature set is chosen (message
                         ' 1587), then that the serial number fits it (messages 1585 and 1586).
                         ' Only when both pass does the wizard move on.
-                        If sFeatureSetID = Nothing OrElse sFeatureSetID = "" OrElse sFeatureSetID = CStr(0) OrElse sFeatureSetID = CStr(FEATURE_SET_ID_SEPARATOR) Then
+                        If sFeatureSetID = Nothing OrElse sFeatureSetID = "" OrElse sFeatureSetID = CStr(FEATURE_SET_ID_NONE) OrElse sFeatureSetID = CStr(FEATURE_SET_ID_SEPARATOR) Then
                             MsgBox(GetMsg(1587, "", "", eGetMsgForceCase.None, -1, False), vbCritical, VerConfig.DisplayName)
                         ElseIf Not SerialNumberOkGivenFeatureSet(txtSerialNumber.Text, sFeatureSetID) Then
                             MsgBox(GetMsg(1585, "", "", eGetMsgForceCase.None, -1, False) & vbNewLine & vbNewLine & GetMsg(1586, "", "", eGetMsgForceCase.None, -1, False), vbCritical, VerConfig.DisplayName)

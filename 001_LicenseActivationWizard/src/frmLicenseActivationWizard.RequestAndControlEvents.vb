@@ -128,7 +128,7 @@ Partial Public Class frmLicenseActivationWizard
                     LaunchEmailWizard(stEmailConfig, ProgramFolders.TempLocation, iResult)
                     ' A result of 123 is the only outcome treated as a failure here; any other
                     ' value counts as success.
-                    If iResult = 123 Then
+                    If iResult = EMAIL_WIZARD_EXIT_CODE_FAILED_TO_LAUNCH_EMAIL_CLIENT Then
                         MsgBox(GetMsg(1542, "", "", eGetMsgForceCase.None, -1, False) & vbCrLf & vbCrLf &
                                GetMsg(1543, "", "", eGetMsgForceCase.None, -1, False),
                                MsgBoxStyle.Critical,
@@ -140,9 +140,9 @@ Partial Public Class frmLicenseActivationWizard
                     ' To, Cc and Subject lines go above a dashed separator. The labels are fetched
                     ' with the fixed language id 1033 instead of the -1 used for on-screen
                     ' messages, so the header reads the same whatever the interface language.
-                    strBody = GetMsg(1529, "", "", eGetMsgForceCase.None, 1033, False) & " " & VerConfig.LicenseActivationEmailMsgToEmail & vbCrLf &
-                              GetMsg(1547, "", "", eGetMsgForceCase.None, 1033, False) & " " & VerConfig.LicenseActivationEmailMsgCcEmail & vbCrLf & vbCrLf &
-                              GetMsg(1548, "", "", eGetMsgForceCase.None, 1033, False) & " " & strSubject & vbCrLf & vbCrLf & vbCrLf &
+                    strBody = GetMsg(1529, "", "", eGetMsgForceCase.None, LANGUAGE_ID_EN_US_ENGLISH, False) & " " & VerConfig.LicenseActivationEmailMsgToEmail & vbCrLf &
+                              GetMsg(1547, "", "", eGetMsgForceCase.None, LANGUAGE_ID_EN_US_ENGLISH, False) & " " & VerConfig.LicenseActivationEmailMsgCcEmail & vbCrLf & vbCrLf &
+                              GetMsg(1548, "", "", eGetMsgForceCase.None, LANGUAGE_ID_EN_US_ENGLISH, False) & " " & strSubject & vbCrLf & vbCrLf & vbCrLf &
                               "----------------------------------------" & vbCrLf & vbCrLf & vbCrLf &
                               strBody
 
@@ -318,8 +318,8 @@ Partial Public Class frmLicenseActivationWizard
 
                     ' Role and country names are resolved with language id 1033, whatever the
                     ' interface language; an empty combo tag falls back to id "0".
-                    Dim strRole As String = GetRoleNameGivenId(CType(CInt(GetComboSelectedItemTag(cbRole, "0")), eRoleType), 1033)
-                    Dim strCountry As String = GetCountryNameGivenId(CInt(GetComboSelectedItemTag(cbCountry, "0")), 1033, False, False)
+                    Dim strRole As String = GetRoleNameGivenId(CType(CInt(GetComboSelectedItemTag(cbRole, "0")), eRoleType), LANGUAGE_ID_EN_US_ENGLISH)
+                    Dim strCountry As String = GetCountryNameGivenId(CInt(GetComboSelectedItemTag(cbCountry, "0")), LANGUAGE_ID_EN_US_ENGLISH, False, False)
 
                     ' Element order is the dongle serial if any, then the feature set and serial
                     ' number, then the product and contact fields, with ActivationRequestCodeAll
