@@ -73,19 +73,19 @@ Module modLanguage_Shared
             ' For example, 1040 returns GetMsg(4324, ...) and 1033 falls to Case Else, returning
             ' GetMsg(4321, ...).
             Select Case LangId
-                Case 1031
+                Case LANGUAGE_ID_DE_DE_GERMAN
                     Return GetMsg(4322, "", "", eGetMsgForceCase.None, -1, False)
-                Case 1036
+                Case LANGUAGE_ID_FR_FR_FRENCH
                     Return GetMsg(4323, "", "", eGetMsgForceCase.None, -1, False)
-                Case 1040
+                Case LANGUAGE_ID_IT_IT_ITALIAN
                     Return GetMsg(4324, "", "", eGetMsgForceCase.None, -1, False)
-                Case 1034
+                Case LANGUAGE_ID_ES_ES_SPANISH
                     Return GetMsg(4325, "", "", eGetMsgForceCase.None, -1, False)
-                Case 1055
+                Case LANGUAGE_ID_TR_TR_TURKISH
                     Return GetMsg(4326, "", "", eGetMsgForceCase.None, -1, False)
-                Case 2052
+                Case LANGUAGE_ID_ZH_CN_CHINESE
                     Return GetMsg(4327, "", "", eGetMsgForceCase.None, -1, False)
-                Case 1041
+                Case LANGUAGE_ID_JA_JP_JAPANESE
                     Return GetMsg(4328, "", "", eGetMsgForceCase.None, -1, False)
                 Case Else
                     Return GetMsg(4321, "", "", eGetMsgForceCase.None, -1, False)
