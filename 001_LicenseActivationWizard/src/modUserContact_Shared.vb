@@ -72,17 +72,17 @@ Module modUserContact_Shared
                 If bIncludeOther Then
                     ' Other, with id 0, is added only on request, so by default only the specific
                     ' roles are offered.
-                    AddToTableList(tblRoles, CStr(0), GetRoleNameGivenId(eRoleType.Other), False)
+                    AddToTableList(tblRoles, CStr(eRoleType.Other), GetRoleNameGivenId(eRoleType.Other), False)
                 End If
                 ' The Id text is the eRoleType integer, for example "3" for Mechanical, so a
                 ' selected value converts straight back to the enum.
-                AddToTableList(tblRoles, CStr(1), GetRoleNameGivenId(eRoleType.Education), False)
-                AddToTableList(tblRoles, CStr(2), GetRoleNameGivenId(eRoleType.Electrical), False)
-                AddToTableList(tblRoles, CStr(3), GetRoleNameGivenId(eRoleType.Mechanical), False)
-                AddToTableList(tblRoles, CStr(4), GetRoleNameGivenId(eRoleType.Mechatronics), False)
-                AddToTableList(tblRoles, CStr(5), GetRoleNameGivenId(eRoleType.Training), False)
-                AddToTableList(tblRoles, CStr(6), GetRoleNameGivenId(eRoleType.Sales), False)
-                AddToTableList(tblRoles, CStr(7), GetRoleNameGivenId(eRoleType.Software), False)
+                AddToTableList(tblRoles, CStr(eRoleType.Education), GetRoleNameGivenId(eRoleType.Education), False)
+                AddToTableList(tblRoles, CStr(eRoleType.Electrical), GetRoleNameGivenId(eRoleType.Electrical), False)
+                AddToTableList(tblRoles, CStr(eRoleType.Mechanical), GetRoleNameGivenId(eRoleType.Mechanical), False)
+                AddToTableList(tblRoles, CStr(eRoleType.Mechatronics), GetRoleNameGivenId(eRoleType.Mechatronics), False)
+                AddToTableList(tblRoles, CStr(eRoleType.Training), GetRoleNameGivenId(eRoleType.Training), False)
+                AddToTableList(tblRoles, CStr(eRoleType.Sales), GetRoleNameGivenId(eRoleType.Sales), False)
+                AddToTableList(tblRoles, CStr(eRoleType.Software), GetRoleNameGivenId(eRoleType.Software), False)
 
                 ' The column names "Id" and "Name" must match the columns AddToTableList creates
                 ' in tblRoles.
