@@ -263,7 +263,7 @@ Module modGrid_Shared
                                     ' breaks become spaces so that one grid row stays one line on
                                     ' the clipboard. CRLF is replaced before a lone LF so that a
                                     ' CRLF yields a single space.
-                                    ColText = CType(.TableModel(row, col), GridStyleInfo).Text
+                                    ColText = .TableModel(row, col).Text
                                     ColText = ColText.Replace(ControlChars.CrLf, Space(1))
                                     ColText = ColText.Replace(ControlChars.Lf, Space(1))
                                     RowText = RowText & ColText

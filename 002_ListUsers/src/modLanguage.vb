@@ -323,10 +323,10 @@ Module modLanguage
                                         ' is set.
                                         If .DropDownItems(j).Tag IsNot Nothing Then
                                             strTagHolder = .DropDownItems(j).Tag
-                                            lngBracket = InStr(CStr(strTagHolder), ",")
+                                            lngBracket = InStr(strTagHolder, ",")
                                             If lngBracket > 0 Then
-                                                strTmp = Mid(CStr(strTagHolder), 1, lngBracket - 1)
-                                                strTmptt = Mid(CStr(strTagHolder), lngBracket + 1)
+                                                strTmp = Mid(strTagHolder, 1, lngBracket - 1)
+                                                strTmptt = Mid(strTagHolder, lngBracket + 1)
 
                                             Else
                                                 strTmp = strTagHolder
@@ -359,10 +359,10 @@ Module modLanguage
                                                 strTmptt = ""
                                                 If .DropDownItems(j).Tag IsNot Nothing Then
                                                     strTagHolder = .DropDownItems(j).Tag
-                                                    lngBracket = InStr(CStr(strTagHolder), ",")
+                                                    lngBracket = InStr(strTagHolder, ",")
                                                     If lngBracket > 0 Then
-                                                        strTmp = Mid(CStr(strTagHolder), 1, lngBracket - 1)
-                                                        strTmptt = Mid(CStr(strTagHolder), lngBracket + 1)
+                                                        strTmp = Mid(strTagHolder, 1, lngBracket - 1)
+                                                        strTmptt = Mid(strTagHolder, lngBracket + 1)
 
                                                     Else
                                                         strTmp = strTagHolder
@@ -386,10 +386,10 @@ Module modLanguage
                                                                 strTmptt = ""
                                                                 If .DropDownItems(k).Tag <> "" Then
                                                                     strTagHolder = .DropDownItems(k).Tag
-                                                                    lngBracket = InStr(CStr(strTagHolder), ",")
+                                                                    lngBracket = InStr(strTagHolder, ",")
                                                                     If lngBracket > 0 Then
-                                                                        strTmp = Mid(CStr(strTagHolder), 1, lngBracket - 1)
-                                                                        strTmptt = Mid(CStr(strTagHolder), lngBracket + 1)
+                                                                        strTmp = Mid(strTagHolder, 1, lngBracket - 1)
+                                                                        strTmptt = Mid(strTagHolder, lngBracket + 1)
 
                                                                     Else
                                                                         strTmp = strTagHolder
@@ -416,10 +416,10 @@ Module modLanguage
                                         strTmptt = ""
                                         If ttt.Tag <> "" Then
                                             strTagHolder = ttt.Tag
-                                            lngBracket = InStr(CStr(strTagHolder), ",")
+                                            lngBracket = InStr(strTagHolder, ",")
                                             If lngBracket > 0 Then
-                                                strTmp = Mid(CStr(strTagHolder), 1, lngBracket - 1)
-                                                strTmptt = Mid(CStr(strTagHolder), lngBracket + 1)
+                                                strTmp = Mid(strTagHolder, 1, lngBracket - 1)
+                                                strTmptt = Mid(strTagHolder, lngBracket + 1)
 
                                             Else
                                                 strTmp = strTagHolder
@@ -450,7 +450,7 @@ Module modLanguage
                             If .TabPages(i).Tag <> "" Then
                                 strTagHolder = .TabPages(i).Tag
 
-                                lngBracket = InStr(CStr(strTagHolder), ",")
+                                lngBracket = InStr(strTagHolder, ",")
                                 If lngBracket > 0 Then
                                     strTmp = Mid(strTagHolder, 1, lngBracket - 1)
                                     strTmptt = Mid(strTagHolder, lngBracket + 1)
@@ -479,7 +479,7 @@ Module modLanguage
                             strTmptt = ""
                             If .TabPages(i).Tag <> "" Then
                                 strTagHolder = .TabPages(i).Tag
-                                lngBracket = InStr(CStr(strTagHolder), ",")
+                                lngBracket = InStr(strTagHolder, ",")
                                 If lngBracket > 0 Then
                                     strTmp = Mid(strTagHolder, 1, lngBracket - 1)
                                     strTmptt = Mid(strTagHolder, lngBracket + 1)
