@@ -140,7 +140,6 @@ Module modErrorHandler_Shared
     ''' </summary>
     Public Function GetErrorLogPathAndFilename() As String
         Try
-            Dim strErrorLogPathAndFilename As String
             'Name for error.log 
             Dim strProgramExe As String = Path.GetFileName(System.Reflection.Assembly.GetExecutingAssembly().CodeBase)
             If ProgramFolders.ErrorLogsLocation = "" Then
@@ -148,10 +147,7 @@ Module modErrorHandler_Shared
                 ' the same folder.
                 ProgramFolders.ErrorLogsLocation = System.AppDomain.CurrentDomain.BaseDirectory
             End If
-            strErrorLogPathAndFilename = ProgramFolders.ErrorLogsLocation & "ErrorLog-" & strProgramExe & ".txt"
-
-
-            Return strErrorLogPathAndFilename
+            Return ProgramFolders.ErrorLogsLocation & "ErrorLog-" & strProgramExe & ".txt"
 
         Catch ex As Exception
             ErrorHandler()

@@ -498,8 +498,7 @@ Module modFileAndFolderFunctions
 
                     If FolderExists(Path) Then
                         For Each FileName In My.Computer.FileSystem.GetFiles(Path, FileIO.SearchOption.SearchTopLevelOnly, WildCard)
-                            Dim ObjInfo = My.Computer.FileSystem.GetFileInfo(FileName)
-                            .Add(ObjInfo.Name)
+                            .Add(My.Computer.FileSystem.GetFileInfo(FileName).Name)
                         Next
 
                     End If

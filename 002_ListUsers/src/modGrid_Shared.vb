@@ -564,7 +564,7 @@ Module modGrid_Shared
                     ' the path is shown, and nothing is opened.
                     System.Diagnostics.Process.Start(SaveAsPathFilename)
                 Else
-                    Dim response As Integer = MsgBox(GetMsg(1017) & ".     " & vbCrLf & vbCrLf & GetMsg(1034, SaveAsPathFilename) & "     ", MsgBoxStyle.Critical, VerConfig.DisplayName)
+                    MsgBox(GetMsg(1017) & ".     " & vbCrLf & vbCrLf & GetMsg(1034, SaveAsPathFilename) & "     ", MsgBoxStyle.Critical, VerConfig.DisplayName)
                 End If
             End If
         Catch ex As Exception
@@ -693,7 +693,7 @@ Module modGrid_Shared
                     System.Diagnostics.Process.Start(SaveAsPathFilename)
                     Return True
                 Else
-                    Dim response As Integer = MsgBox(GetMsg(1017) & ".     " & vbCrLf & vbCrLf & GetMsg(1034, SaveAsPathFilename) & "     ", MsgBoxStyle.Critical, VerConfig.DisplayName)
+                    MsgBox(GetMsg(1017) & ".     " & vbCrLf & vbCrLf & GetMsg(1034, SaveAsPathFilename) & "     ", MsgBoxStyle.Critical, VerConfig.DisplayName)
                     Return False
                 End If
             End If
@@ -802,13 +802,11 @@ Module modGrid_Shared
 
         Try
             Dim xlObj As Object
-            Dim CreateObjPath As String
             Dim xlAppVersion As Object
 
-            CreateObjPath = "Excel.Application"
             ' Any failure here, such as Excel not being installed or COM creation failing, falls
             ' through to the catch and returns None without reporting an error.
-            xlObj = CreateObject(CreateObjPath)
+            xlObj = CreateObject("Excel.Application")
             xlAppVersion = xlObj.Version
 
             ' Version is compared numerically through late binding, so a version string such as

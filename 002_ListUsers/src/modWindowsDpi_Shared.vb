@@ -115,11 +115,9 @@ Module modWindowsDpi_Shared
         Dim ScaledImage As Bitmap, grScaledImage As Graphics
 
         Try
-            Dim WindowsDpiScaleFactor1 As Single = WindowsDpiScaleFactor
-
             ' The target bitmap is the source size times the factor, so 100x40 at 1.25 becomes
             ' 125x50, and the source is drawn stretched over it.
-            ScaledImage = New Bitmap(CInt(imgSource.Width * WindowsDpiScaleFactor1), CInt(imgSource.Height * WindowsDpiScaleFactor1))
+            ScaledImage = New Bitmap(CInt(imgSource.Width * WindowsDpiScaleFactor), CInt(imgSource.Height * WindowsDpiScaleFactor))
             grScaledImage = Graphics.FromImage(ScaledImage)
             grScaledImage.DrawImage(imgSource, 0, 0, ScaledImage.Width + 1, ScaledImage.Height + 1)
             grScaledImage.Dispose()
