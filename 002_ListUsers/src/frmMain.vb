@@ -197,10 +197,10 @@ Public Class frmMain
                 ' The product code and box enumeration option depend on which kind of firm code
                 ' this is. Both are then used to filter the boxes, box entries and users below.
                 If IsCmActFirmCode(nFirmCode) Then
-                    CmGBPrCode = 103
+                    CmGBPrCode = PRODUCT_CODE_ACT
                     CmGBOptions = CType(4, CodeMeter.CmGetBoxesOption)
                 Else
-                    CmGBPrCode = 203
+                    CmGBPrCode = PRODUCT_CODE_DGL
                     CmGBOptions = CType(1, CodeMeter.CmGetBoxesOption)
                 End If
 
