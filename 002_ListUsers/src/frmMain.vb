@@ -218,12 +218,12 @@ Public Class frmMain
 
                 If hcmse IsNot Nothing Then
                     Dim arrBoxInfo() As CodeMeter.CmBoxInfo = cmApi.CmGetBoxes(hcmse, CmGBOptions)
-                    Dim ofic As Integer
+                    Dim nBox As Integer
                     If arrBoxInfo IsNot Nothing Then
                         ' For each box, the previous handle (the firm-level one on the first pass)
                         ' is released, and a new access is opened to the product on that box by
                         ' its mask and serial.
-                        For ofic = 0 To arrBoxInfo.GetUpperBound(0)
+                        For nBox = 0 To arrBoxInfo.GetUpperBound(0)
                             If hcmse IsNot Nothing Then
                                 cmApi.CmRelease(hcmse)
                                 hcmse = Nothing
@@ -235,8 +235,8 @@ Public Class frmMain
                                 cmAcc.FirmCode = nFirmCode
                                 cmAcc.ProductCode = CmGBPrCode
                                 cmAcc.FeatureCode = 0
-                                cmAcc.BoxMask = arrBoxInfo(ofic).BoxMask
-                                cmAcc.SerialNumber = arrBoxInfo(ofic).SerialNumber
+                                cmAcc.BoxMask = arrBoxInfo(nBox).BoxMask
+                                cmAcc.SerialNumber = arrBoxInfo(nBox).SerialNumber
 
                                 hcmse = cmApi.CmAccess2(cmAccOpt, cmAcc)
                             End If
@@ -245,28 +245,28 @@ Public Class frmMain
                                 ' Box contents and network user info come from the same per-box
                                 ' handle. If either is Nothing, the box adds no rows, not even a
                                 ' placeholder.
-                                Dim arrBoxEntries() As CodeMeter.CmBoxEntry2 = cmApi.CmGetBoxContents2(hcmse, CType(3, CodeMeter.CmGetBoxContentsOption), nFirmCode, arrBoxInfo(ofic))
+                                Dim arrBoxEntries() As CodeMeter.CmBoxEntry2 = cmApi.CmGetBoxContents2(hcmse, CType(3, CodeMeter.CmGetBoxContentsOption), nFirmCode, arrBoxInfo(nBox))
                                 Dim arrNetUsers() As CodeMeter.CmNetInfoUserExt = cmApi.CmGetInfo(hcmse, CType(22, CodeMeter.CmGetInfoOption))
 
                                 If arrBoxEntries IsNot Nothing AndAlso arrNetUsers IsNot Nothing Then
-                                    Dim strDglSn As String = GetDglSnString(arrBoxInfo(ofic).BoxMask, arrBoxInfo(ofic).SerialNumber)
+                                    Dim strDglSn As String = GetDglSnString(arrBoxInfo(nBox).BoxMask, arrBoxInfo(nBox).SerialNumber)
 
-                                    For ofic1 As Integer = 0 To arrBoxEntries.GetUpperBound(0)
+                                    For nEntry As Integer = 0 To arrBoxEntries.GetUpperBound(0)
                                         ' Only entries of the chosen product with a positive
                                         ' network seat count produce a group.
-                                        Dim MaxUserCount As Integer = GetCmStickNetworkMaxUsers(arrBoxEntries(ofic1))
+                                        Dim MaxUserCount As Integer = GetCmStickNetworkMaxUsers(arrBoxEntries(nEntry))
 
-                                        If arrBoxEntries(ofic1).ProductCode = CmGBPrCode AndAlso MaxUserCount > 0 Then
-                                            Dim FreeUserCount As Integer = GetCmStickNetworkFreeUsers(arrBoxInfo(ofic).BoxMask, arrBoxInfo(ofic).SerialNumber, nFirmCode, CmGBPrCode)
+                                        If arrBoxEntries(nEntry).ProductCode = CmGBPrCode AndAlso MaxUserCount > 0 Then
+                                            Dim FreeUserCount As Integer = GetCmStickNetworkFreeUsers(arrBoxInfo(nBox).BoxMask, arrBoxInfo(nBox).SerialNumber, nFirmCode, CmGBPrCode)
                                             Dim nUsers As Integer = 0
-                                            Dim FeatureMap As UInt32 = arrBoxEntries(ofic1).FeatureMap
+                                            Dim FeatureMap As UInt32 = arrBoxEntries(nEntry).FeatureMap
                                             Dim strFsName As String = ""
                                             For Each itm In arrNetUsers
                                                 ' A user belongs to this group only if the box mask,
                                                 ' serial and product code all match, and becomes a
                                                 ' row only if its AccessMode equals the value
                                                 ' tested.
-                                                If itm.Mask = arrBoxInfo(ofic).BoxMask AndAlso itm.Serial = arrBoxInfo(ofic).SerialNumber AndAlso itm.ProductCode = CmGBPrCode Then
+                                                If itm.Mask = arrBoxInfo(nBox).BoxMask AndAlso itm.Serial = arrBoxInfo(nBox).SerialNumber AndAlso itm.ProductCode = CmGBPrCode Then
                                                     FeatureMap = itm.FeatureMap
 
                                                     If itm.AccessMode = 768UL Then
@@ -347,11 +347,11 @@ Public Class frmMain
                                             ' placeholder row stays unnumbered. This runs again
                                             ' for each qualifying box entry and renumbers the same
                                             ' rows.
-                                            For ofic3 As Integer = 0 To tbl.Rows.Count - 1
-                                                If tbl.Rows(ofic3)(COL_DGL_SN) = strDglSn Then
-                                                    If tbl.Rows(ofic3)(COL_ADDRESS) <> "" Then
+                                            For nRow As Integer = 0 To tbl.Rows.Count - 1
+                                                If tbl.Rows(nRow)(COL_DGL_SN) = strDglSn Then
+                                                    If tbl.Rows(nRow)(COL_ADDRESS) <> "" Then
                                                         n += 1
-                                                        tbl.Rows(ofic3)(COL_NUM) = CStr(n)
+                                                        tbl.Rows(nRow)(COL_NUM) = CStr(n)
                                                     End If
                                                 End If
                                             Next

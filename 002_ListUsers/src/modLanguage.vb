@@ -580,48 +580,48 @@ Module modLanguage
     Private Sub GetTagVars(ByRef strTag As String, ByRef MsgId As Integer, ByRef strVar1 As String, ByRef strVar2 As String)
         Dim i As Integer
 
-        Dim lngHolder As String
+        Dim strMsgIdHolder As String
         Try
             Dim intCounter As Integer
-            Dim tmp() As Integer
-            ' tmp holds the position just before each segment's start, beginning with 0 for the
+            Dim arrBounds() As Integer
+            ' arrBounds holds the position just before each segment's start, beginning with 0 for the
             ' first segment. For an empty tag it is not set up here, and MsgId is never assigned.
             If strTag <> "" Then
                 intCounter = 1
-                ReDim tmp(intCounter - 1)
-                tmp(intCounter - 1) = 0
+                ReDim arrBounds(intCounter - 1)
+                arrBounds(intCounter - 1) = 0
             End If
-            ' Records each dash position, e.g. "120-5-abc" gives tmp = 0, 4, 6 and intCounter 3.
+            ' Records each dash position, e.g. "120-5-abc" gives arrBounds = 0, 4, 6 and intCounter 3.
             For i = 1 To Len(strTag)
                 If Mid(strTag, i, 1) = "-" Then
                     intCounter = intCounter + 1
-                    ReDim Preserve tmp(intCounter - 1)
-                    tmp(intCounter - 1) = i
+                    ReDim Preserve arrBounds(intCounter - 1)
+                    arrBounds(intCounter - 1) = i
                 End If
             Next
             ' A final entry at length + 1 closes the last segment, giving 0, 4, 6, 10 in the
             ' example. Each segment is the text between two neighbouring entries.
-            ReDim Preserve tmp(intCounter)
-            tmp(intCounter) = Len(strTag) + 1
+            ReDim Preserve arrBounds(intCounter)
+            arrBounds(intCounter) = Len(strTag) + 1
             ' Both values are always cleared, so values from a previous tag part never carry over.
             ' MsgId is not cleared.
             strVar1 = ""
             strVar2 = ""
-            ' Segment i runs from tmp(i) + 1 with length tmp(i + 1) - tmp(i) - 1, e.g. segment 1
+            ' Segment i runs from arrBounds(i) + 1 with length arrBounds(i + 1) - arrBounds(i) - 1, e.g. segment 1
             ' is Mid(tag, 5, 1) = "5". The UBound tests stop at the last real segment.
             For i = 0 To intCounter
                 If i > Len(strTag) Then Exit For
-                If i = 0 And (i + 1) <= UBound(tmp) Then
-                    lngHolder = Mid(strTag, tmp(i) + 1, tmp(i + 1) - tmp(i) - 1)
-                    If IsNumeric(lngHolder) Then
-                        MsgId = CInt(lngHolder)
+                If i = 0 And (i + 1) <= UBound(arrBounds) Then
+                    strMsgIdHolder = Mid(strTag, arrBounds(i) + 1, arrBounds(i + 1) - arrBounds(i) - 1)
+                    If IsNumeric(strMsgIdHolder) Then
+                        MsgId = CInt(strMsgIdHolder)
                     Else
                         MsgId = 0
                     End If
-                ElseIf i = 1 And (i + 1) <= UBound(tmp) Then
-                    strVar1 = Mid(strTag, tmp(i) + 1, tmp(i + 1) - tmp(i) - 1)
-                ElseIf i = 2 And (i + 1) <= UBound(tmp) Then
-                    strVar2 = Mid(strTag, tmp(i) + 1, tmp(i + 1) - tmp(i) - 1)
+                ElseIf i = 1 And (i + 1) <= UBound(arrBounds) Then
+                    strVar1 = Mid(strTag, arrBounds(i) + 1, arrBounds(i + 1) - arrBounds(i) - 1)
+                ElseIf i = 2 And (i + 1) <= UBound(arrBounds) Then
+                    strVar2 = Mid(strTag, arrBounds(i) + 1, arrBounds(i + 1) - arrBounds(i) - 1)
                 End If
             Next
         Catch ex As Exception

@@ -38,7 +38,7 @@ Module modLanguage_Shared
             cbList.Items.Clear()
 
             '*** Load language table
-            Dim tblLang1 As New DataTable
+            Dim tblLangList As New DataTable
 
 
             Dim i As Integer
@@ -54,12 +54,12 @@ Module modLanguage_Shared
                 If Not IsLanguageOptionEnabled(CInt(LangId)) Then Continue For
 
                 '*** Add to table list
-                AddToTableList(tblLang1, CStr(LangId), GetLangNameGivenLangId(CInt(LangId)), False)
+                AddToTableList(tblLangList, CStr(LangId), GetLangNameGivenLangId(CInt(LangId)), False)
 
             Next
 
             '*** Load item list from table
-            LoadComboBoxListFromDataTable(tblLang1, "Id", "Name", cbList, -1, False, False, "", "", "")
+            LoadComboBoxListFromDataTable(tblLangList, "Id", "Name", cbList, -1, False, False, "", "", "")
 
             '*** Re-select last item in the list
             SetComboSelectedItemGivenTag(cbList, CStr(SelectLangId))
