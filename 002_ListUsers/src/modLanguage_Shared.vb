@@ -78,13 +78,13 @@ Module modLanguage_Shared
         Try
 
             Select Case LangId
-                Case 1031 : Return GetMsg(4322, "", "", eGetMsgForceCase.None, -1, False) ' German
-                Case 1036 : Return GetMsg(4323, "", "", eGetMsgForceCase.None, -1, False) ' French
-                Case 1040 : Return GetMsg(4324, "", "", eGetMsgForceCase.None, -1, False) ' Italian
-                Case 1034 : Return GetMsg(4325, "", "", eGetMsgForceCase.None, -1, False) ' Spanish
-                Case 1055 : Return GetMsg(4326, "", "", eGetMsgForceCase.None, -1, False) ' Turkish
-                Case 2052 : Return GetMsg(4327, "", "", eGetMsgForceCase.None, -1, False) ' Chinese Simplified
-                Case 1041 : Return GetMsg(4328, "", "", eGetMsgForceCase.None, -1, False) ' Japanese
+                Case LANG_ID_GERMAN : Return GetMsg(4322, "", "", eGetMsgForceCase.None, -1, False) ' German
+                Case LANG_ID_FRENCH : Return GetMsg(4323, "", "", eGetMsgForceCase.None, -1, False) ' French
+                Case LANG_ID_ITALIAN : Return GetMsg(4324, "", "", eGetMsgForceCase.None, -1, False) ' Italian
+                Case LANG_ID_SPANISH : Return GetMsg(4325, "", "", eGetMsgForceCase.None, -1, False) ' Spanish
+                Case LANG_ID_TURKISH : Return GetMsg(4326, "", "", eGetMsgForceCase.None, -1, False) ' Turkish
+                Case LANG_ID_CHINESE : Return GetMsg(4327, "", "", eGetMsgForceCase.None, -1, False) ' Chinese Simplified
+                Case LANG_ID_JAPANESE : Return GetMsg(4328, "", "", eGetMsgForceCase.None, -1, False) ' Japanese
                 Case Else : Return GetMsg(4321, "", "", eGetMsgForceCase.None, -1, False) ' English
             End Select
 
@@ -108,19 +108,19 @@ Module modLanguage_Shared
 
             '*** Only the supported languages keep their id, all others are reset to the default
             Select Case CInt(ProgramOptions.LangaugeID)
-                Case 1031 ' German
+                Case LANG_ID_GERMAN ' German
                 Case 1032 : GoTo SetDefault1033 ' "Ελληνικά"
-                Case 1033 ' English
-                Case 1034 'Spanish - Traditional Sort
+                Case LANG_ID_ENGLISH ' English
+                Case LANG_ID_SPANISH 'Spanish - Traditional Sort
                 Case 1035 : GoTo SetDefault1033 'Finnish
-                Case 1036 ' French
+                Case LANG_ID_FRENCH ' French
                 Case 1037 : GoTo SetDefault1033 ' "עברית"
                 Case 1038 : GoTo SetDefault1033 ' Magyar
                 Case 1039 : GoTo SetDefault1033 ' "Íslenska"
-                Case 1040 'Italian
-                Case 1041 'Japanese
-                Case 1055 ' Turkish
-                Case 2052 'Chinese
+                Case LANG_ID_ITALIAN 'Italian
+                Case LANG_ID_JAPANESE 'Japanese
+                Case LANG_ID_TURKISH ' Turkish
+                Case LANG_ID_CHINESE 'Chinese
                 ' Any id not named above, including negative or zero values, goes to the English
                 ' default.
                 Case Else : GoTo SetDefault1033
@@ -131,12 +131,12 @@ Module modLanguage_Shared
 ' Reached only by GoTo, because straight-line flow leaves through Exit Sub before this label.
 SetDefault1033:
             '*** Set default 
-            ProgramOptions.LangaugeID = 1033
+            ProgramOptions.LangaugeID = LANG_ID_ENGLISH
 
         Catch ex As Exception
             ErrorHandler("", MsgBoxStyle.OkOnly, True, True)
             ' An error while checking also resets the option to English.
-            ProgramOptions.LangaugeID = 1033
+            ProgramOptions.LangaugeID = LANG_ID_ENGLISH
         End Try
 
     End Sub
@@ -158,13 +158,13 @@ SetDefault1033:
             End If
 
             Select Case local_LanguageId
-                Case 1031 : Return "de-DE" '' German
-                Case 1036 : Return "fr-FR" '' French
-                Case 1040 : Return "it-IT" '' Italian
-                Case 1034 : Return "es-ES" '' Spanish
-                Case 1055 : Return "tr-TR" ' Turkish
-                Case 2052 : Return "zh-CN" '' China "Simplified"
-                Case 1041 : Return "ja-JP" '' Japanese
+                Case LANG_ID_GERMAN : Return "de-DE" '' German
+                Case LANG_ID_FRENCH : Return "fr-FR" '' French
+                Case LANG_ID_ITALIAN : Return "it-IT" '' Italian
+                Case LANG_ID_SPANISH : Return "es-ES" '' Spanish
+                Case LANG_ID_TURKISH : Return "tr-TR" ' Turkish
+                Case LANG_ID_CHINESE : Return "zh-CN" '' China "Simplified"
+                Case LANG_ID_JAPANESE : Return "ja-JP" '' Japanese
                 Case Else : Return "en-US" ' English
             End Select
 
@@ -183,7 +183,7 @@ SetDefault1033:
         Try
 
             '*** Set default
-            Dim LangageId As Long = 1033
+            Dim LangageId As Long = LANG_ID_ENGLISH
 
             '*** Check if general setting file exists (new program install)
             If FileExists(ProgramFolders.ProgramOptions.GeneralPathAndFilename) Then
@@ -195,7 +195,7 @@ SetDefault1033:
                     ' The element name must keep the same spelling as the option field, or
                     ' existing files would not be matched. "1033" is also passed as the fallback
                     ' text for a missing element.
-                    GetXmlValue(fileContents, "LangaugeID", LangageId, False, False, True, False, False, CStr(1033))
+                    GetXmlValue(fileContents, "LangaugeID", LangageId, False, False, True, False, False, CStr(LANG_ID_ENGLISH))
 
                 End If
 
@@ -205,7 +205,7 @@ SetDefault1033:
 
         Catch ex As Exception
             ErrorHandler("", MsgBoxStyle.OkOnly, True, True)
-            Return 1033
+            Return LANG_ID_ENGLISH
         End Try
 
     End Function
@@ -224,19 +224,19 @@ SetDefault1033:
             Select Case IsoAlpha2.ToLower()
                 ' Each pair here is the exact reverse of GetLanguageIsoAlpha2GivenLangId below, so
                 ' adding a language means editing both.
-                Case "de" : Return 1031
-                Case "fr" : Return 1036
-                Case "it" : Return 1040
-                Case "es" : Return 1034
-                Case "tr" : Return 1055
-                Case "zh" : Return 2052
-                Case "ja" : Return 1041
-                Case Else : Return 1033
+                Case "de" : Return LANG_ID_GERMAN
+                Case "fr" : Return LANG_ID_FRENCH
+                Case "it" : Return LANG_ID_ITALIAN
+                Case "es" : Return LANG_ID_SPANISH
+                Case "tr" : Return LANG_ID_TURKISH
+                Case "zh" : Return LANG_ID_CHINESE
+                Case "ja" : Return LANG_ID_JAPANESE
+                Case Else : Return LANG_ID_ENGLISH
             End Select
 
         Catch ex As Exception
             ErrorHandler("", MsgBoxStyle.OkOnly, True, True)
-            Return 1033
+            Return LANG_ID_ENGLISH
         End Try
 
     End Function
@@ -249,13 +249,13 @@ SetDefault1033:
         Try
 
             Select Case LangId
-                Case 1031 : Return "de"
-                Case 1036 : Return "fr"
-                Case 1040 : Return "it"
-                Case 1034 : Return "es"
-                Case 1055 : Return "tr"
-                Case 2052 : Return "zh"
-                Case 1041 : Return "ja"
+                Case LANG_ID_GERMAN : Return "de"
+                Case LANG_ID_FRENCH : Return "fr"
+                Case LANG_ID_ITALIAN : Return "it"
+                Case LANG_ID_SPANISH : Return "es"
+                Case LANG_ID_TURKISH : Return "tr"
+                Case LANG_ID_CHINESE : Return "zh"
+                Case LANG_ID_JAPANESE : Return "ja"
                 Case Else : Return "en"
             End Select
 
@@ -277,14 +277,14 @@ SetDefault1033:
         Try
 
             ' Add throws on a duplicate key, so each id may appear only once in this list.
-            isoAlpha2Dictionary.Add(1033, GetLanguageIsoAlpha2GivenLangId(1033)) ' English (always enabled)
-            isoAlpha2Dictionary.Add(1031, GetLanguageIsoAlpha2GivenLangId(1031)) ' German
-            isoAlpha2Dictionary.Add(1036, GetLanguageIsoAlpha2GivenLangId(1036)) ' French
-            isoAlpha2Dictionary.Add(1040, GetLanguageIsoAlpha2GivenLangId(1040)) ' Italian
-            isoAlpha2Dictionary.Add(1034, GetLanguageIsoAlpha2GivenLangId(1034)) ' Spanish
-            isoAlpha2Dictionary.Add(1055, GetLanguageIsoAlpha2GivenLangId(1055)) ' Turkish
-            isoAlpha2Dictionary.Add(2052, GetLanguageIsoAlpha2GivenLangId(2052)) ' Chinese - China (simplified)
-            isoAlpha2Dictionary.Add(1041, GetLanguageIsoAlpha2GivenLangId(1041)) ' Japanese
+            isoAlpha2Dictionary.Add(LANG_ID_ENGLISH, GetLanguageIsoAlpha2GivenLangId(LANG_ID_ENGLISH)) ' English (always enabled)
+            isoAlpha2Dictionary.Add(LANG_ID_GERMAN, GetLanguageIsoAlpha2GivenLangId(LANG_ID_GERMAN)) ' German
+            isoAlpha2Dictionary.Add(LANG_ID_FRENCH, GetLanguageIsoAlpha2GivenLangId(LANG_ID_FRENCH)) ' French
+            isoAlpha2Dictionary.Add(LANG_ID_ITALIAN, GetLanguageIsoAlpha2GivenLangId(LANG_ID_ITALIAN)) ' Italian
+            isoAlpha2Dictionary.Add(LANG_ID_SPANISH, GetLanguageIsoAlpha2GivenLangId(LANG_ID_SPANISH)) ' Spanish
+            isoAlpha2Dictionary.Add(LANG_ID_TURKISH, GetLanguageIsoAlpha2GivenLangId(LANG_ID_TURKISH)) ' Turkish
+            isoAlpha2Dictionary.Add(LANG_ID_CHINESE, GetLanguageIsoAlpha2GivenLangId(LANG_ID_CHINESE)) ' Chinese - China (simplified)
+            isoAlpha2Dictionary.Add(LANG_ID_JAPANESE, GetLanguageIsoAlpha2GivenLangId(LANG_ID_JAPANESE)) ' Japanese
 
             Return isoAlpha2Dictionary
 
